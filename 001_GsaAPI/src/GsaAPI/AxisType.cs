@@ -1,0 +1,13 @@
+namespace GsaAPI
+{
+/// <summary>
+/// Kind of coordinate axis system; UNDEF is zero.
+/// </summary>
+public enum AxisType
+{
+	UNDEF,
+	CARTESIAN,
+	CYLINDRICAL,
+	SPHERICAL
+}
+}

@@ -1,0 +1,24 @@
+using System;
+
+namespace gsa_statica_link
+{
+    public class SectionDimension
+    {
+        public double Depth { get; set; }
+        public double Breadth { get; set; }
+        public double Thickness { get; set; }
+
+        /// <summary>
+        /// Expects three parts separated by 'x'. Fewer parts throw IndexOutOfRangeException, and
+        /// conversion uses the current culture.
+        /// </summary>
+        public static SectionDimension CreateRHSDimension(string spec)
+        {
+           
+            // spec in format 762x254x25
+            string[] dims = spec.Split ('x');
+            return new SectionDimension() { Depth = System.Convert.ToDouble(dims[0]), Breadth= System.Convert.ToDouble(dims[1]), Thickness = System.Convert.ToDouble(dims[2]) };
+        }
+
+    }
+}
