@@ -4,6 +4,8 @@ using Microsoft.Win32;
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
+using System.Reflection;
 using System.Runtime.InteropServices;
 
 namespace gsa_statica_link
@@ -37,7 +39,10 @@ namespace gsa_statica_link
             Type oGSAType = null;
             Guid oGSAGuid;
             oGSAGuid = new Guid("77644F17-E6EB-49E3-AA35-39CC6A3484C9");
-            oGSAType = System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(oGSAGuid);
+            // Mono has no COM class registry: there the class that carries the id is found among the
+            // program's own assemblies.
+            oGSAType = Type.GetType("Mono.Runtime") == null ? System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(oGSAGuid)
+                : Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll").SelectMany(f => Assembly.LoadFrom(f).GetTypes()).First(t => t.IsClass && t.GUID == oGSAGuid);
             var oGSAObj = Activator.CreateInstance(oGSAType);
             return (ComAuto)oGSAObj;
         }
@@ -46,7 +51,7 @@ namespace gsa_statica_link
         /// Reads the default icon path from the registry and takes the folder of the first
         /// comma-separated field. A missing key throws.
         /// </summary>
-        string GetIDEAStaticaConnectionPath()
+        internal static string GetIDEAStaticaConnectionPath()
         {
             using (RegistryKey ideaConnectionKey =
                     Microsoft.Win32.Registry.LocalMachine.OpenSubKey(

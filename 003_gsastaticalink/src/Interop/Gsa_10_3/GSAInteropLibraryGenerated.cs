@@ -7,7 +7,6 @@ namespace Interop.Gsa_10_3
     /// <summary>
     /// The strongly-typed enumeration generated from the type library.
     /// </summary>
-    [TypeIdentifier("20DB867B-F831-4BD2-8A3E-9EE5BF9FB6C2", "Interop.Gsa_10_3.MaterialType")]
     public enum MaterialType
     {
         /// <summary>
@@ -63,7 +62,6 @@ namespace Interop.Gsa_10_3
     /// </summary>
     [Guid("B466869E-7E42-4244-AB90-823FE8085B26")]
     [StructLayout(LayoutKind.Sequential, Pack = 8)]
-    [TypeIdentifier("20DB867B-F831-4BD2-8A3E-9EE5BF9FB6C2", "Interop.Gsa_10_3.GsaNode")]
     public struct GsaNode
     {
         public int Ref;
@@ -100,7 +98,6 @@ namespace Interop.Gsa_10_3
     /// </summary>
     [Guid("BDBD3F00-FA3C-4F06-9895-724EA7BB6EF8")]
     [StructLayout(LayoutKind.Sequential, Pack = 8)]
-    [TypeIdentifier("20DB867B-F831-4BD2-8A3E-9EE5BF9FB6C2", "Interop.Gsa_10_3.GsaSection")]
     public struct GsaSection
     {
         public int Ref;
@@ -136,7 +133,6 @@ namespace Interop.Gsa_10_3
     /// </summary>
     [Guid("FDFBB6AE-D4E5-471F-AFEA-84E236695A83")]
     [ComImport()]
-    [TypeIdentifier()]
     public interface IComAuto
     {
 

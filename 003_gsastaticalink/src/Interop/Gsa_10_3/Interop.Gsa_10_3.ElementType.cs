@@ -3,7 +3,6 @@
 namespace Interop.Gsa_10_3
 {
     [global::System.Runtime.InteropServices.GuidAttribute("2DB40E72-08B7-417F-8249-48D83BCE1135")]
-    [global::System.Runtime.InteropServices.TypeIdentifierAttribute("20DB867B-F831-4BD2-8A3E-9EE5BF9FB6C2", "Interop.Gsa_10_3.ElementType")]
     public enum ElementType
     {
         BAR = 1,

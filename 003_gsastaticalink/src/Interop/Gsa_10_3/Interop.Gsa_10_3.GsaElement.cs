@@ -3,7 +3,6 @@
 namespace Interop.Gsa_10_3
 {
     [global::System.Runtime.InteropServices.GuidAttribute("5B748F06-D97E-47D8-8281-B84DDB4D50CE")]
-    [global::System.Runtime.InteropServices.TypeIdentifierAttribute("20DB867B-F831-4BD2-8A3E-9EE5BF9FB6C2", "Interop.Gsa_10_3.GsaElement")]
     [global::System.Runtime.InteropServices.StructLayout(global::System.Runtime.InteropServices.LayoutKind.Sequential, Pack = 8)]
     public partial struct GsaElement
     {
