@@ -867,7 +867,7 @@ internal partial class Module1 {
   [System.Security.SecurityCriticalAttribute()]
   internal unsafe static void djp(object value) {
     // bfc is cleared before djq runs.
-    bfc = 0;
+    bfc = null;
     djq(value);
   }
 

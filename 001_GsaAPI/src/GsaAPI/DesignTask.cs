@@ -70,6 +70,7 @@ namespace GsaAPI
     }
   }
 
+#if DESIGNTASK_SECOND_COPY // DesignTask is built from MemberClasses.cs
   /// <summary>
   /// Represents a design task.
   /// </summary>
@@ -100,6 +101,7 @@ namespace GsaAPI
       }
     }
   }
+#endif
 }
 
 namespace Pellenex
@@ -111,7 +113,7 @@ namespace Pellenex
   [StructLayout(LayoutKind.Sequential, Size = 904)]
   [NativeCppClass]
   [UnsafeValueType]
-  internal struct CDesignTask
+  internal partial struct CDesignTask
   {
     private long _data;
 

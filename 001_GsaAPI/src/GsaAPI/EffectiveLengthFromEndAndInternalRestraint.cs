@@ -3,7 +3,7 @@ using Pellenex.Data;
 
 namespace GsaAPI
 {
-  public class EffectiveLengthFromEndAndInternalRestraint : EffectiveLengthFromEndRestraintAndGeometry
+  public partial class EffectiveLengthFromEndAndInternalRestraint : EffectiveLengthFromEndRestraintAndGeometry
   {
     public unsafe InternalContinuousRestraint RestraintAlongMember
     {

@@ -1,6 +1,6 @@
 namespace GsaAPI
 {
-  public class EffectiveLengthFromEndRestraintAndGeometry : EffectiveLength
+  public partial class EffectiveLengthFromEndRestraintAndGeometry : EffectiveLength
   {
     /// <summary>
     /// Top and/or bottom flange rotational and lateral restraints at member end 1

@@ -7,7 +7,7 @@ namespace GsaAPI
   /// Effective lengths are stored natively as one signed double: negative means Relative, holding
   /// the magnitude.
   /// </summary>
-  public class EffectiveLengthFromUserSpecifiedValue : EffectiveLength
+  public partial class EffectiveLengthFromUserSpecifiedValue : EffectiveLength
   {
     /// <summary>
     /// Effective length about the local y-axis and its option.

@@ -9,7 +9,7 @@ namespace GsaAPI
     /// Wraps a native element. It frees the element only when there is no owner. Owned elements
     /// belong to the model that handed them out.
     /// </summary>
-    public class ElementNativeWrapper: SidAblility, IDisposable
+    public partial class ElementNativeWrapper: SidAblility, IDisposable
     {
         private object m_owner;
         private unsafe Pellenex.Data.CElement* m_pWrapped;

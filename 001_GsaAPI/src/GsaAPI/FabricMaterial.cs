@@ -9,7 +9,7 @@ namespace GsaAPI
     /// Wraps a native fabric material. It frees the material only when there is no owner, using the
     /// teardown call followed by a delete whose size matches the allocation.
     /// </summary>
-    public unsafe class FabricNativeWrapper : SidAblility, IDisposable
+    public unsafe partial class FabricNativeWrapper : SidAblility, IDisposable
     {
         private object m_owner; private unsafe Pellenex.Data.Design.CMatFabric *m_pWrapped; internal unsafe Pellenex.Data.Design.CMatFabric* Wrapped() { return this.m_pWrapped; } private unsafe void DestroyNative() { if ((m_owner == null)) { Pellenex.Data.Design.CMatFabric* pOwned = m_pWrapped; if ((pOwned != null)) { Pellenex.Data.Design.CMatFabric* pDel = pOwned; Module1.dvq(pDel); Module1.delete(((void*)(pOwned)), ((ulong)(2008L))); m_pWrapped = null; } } } private void FinalizeNative() { this.DestroyNative(); }
         /// <summary>

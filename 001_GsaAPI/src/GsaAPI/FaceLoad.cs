@@ -95,6 +95,7 @@ namespace GsaAPI
 				global::System.GC.KeepAlive(this);
 				return result;
 			}
+			set { CheckEditability(); global::Pellenex.CList.SetEntityType(global::Pellenex.Data.CLoadBase.GetList((global::Pellenex.Data.CLoadBase*)Wrapped()), global::Module1.bss(value)); global::System.GC.KeepAlive(this); }
 		}
 
 		public unsafe int Case
@@ -129,6 +130,7 @@ namespace GsaAPI
 				// numbers.
 				return (global::GsaAPI.FaceLoadType)result;
 			}
+			set { CheckEditability(); global::Module1.dyq((global::Pellenex.Data.CFaceLoadBase*)Wrapped(), (global::Pellenex.Data.CFaceLoadBase.Load2D)value); global::System.GC.KeepAlive(this); }
 		}
 
 		public unsafe int AxisProperty

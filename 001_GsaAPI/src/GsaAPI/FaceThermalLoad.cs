@@ -99,6 +99,7 @@ namespace GsaAPI
 				global::System.GC.KeepAlive(this);
 				return result;
 			}
+			set { CheckEditability(); global::Pellenex.CList.SetEntityType(global::Pellenex.Data.CLoadBase.GetList((global::Pellenex.Data.CLoadBase*)Wrapped()), global::Module1.bss(value)); global::System.GC.KeepAlive(this); }
 		}
 
 		public unsafe int Case

@@ -107,7 +107,7 @@ namespace GsaAPI
 				// Write-only, like Element.Colour: the boxed value is converted to a uint before
 				// it reaches the native named entity.
 				global::Pellenex.Data.CMember* wrapped = Wrapped();
-				uint colour = global::Convert.ColourRGBToCOLORREF(value);
+				uint colour = global::GsaAPI.Convert.ColourRGBToCOLORREF(value);
 				global::Module1.dqg((global::Pellenex.NamedEntity*)wrapped, colour);
 				global::System.GC.KeepAlive(this);
 			}

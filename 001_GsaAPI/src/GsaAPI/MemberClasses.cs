@@ -393,7 +393,7 @@ namespace GsaAPI
 
     #region Properties 
     /// <summary>
-    /// Read-only here. CLoadBase.GetList yields the load's native list, and Convert.ToEntityType
+    /// CLoadBase.GetList yields the load's native list, and Convert.ToEntityType
     /// maps that list's entity type to the managed enum.
     /// </summary>
     public unsafe EntityType EntityType
@@ -404,6 +404,7 @@ namespace GsaAPI
         GC.KeepAlive(this);
         return type;
       }
+      set { CheckEditability(); Pellenex.CList.SetEntityType(Pellenex.Data.CLoadBase.GetList((Pellenex.Data.CLoadBase*)Wrapped()), Module1.bss(value)); GC.KeepAlive(this); }
     }
 
     /// <summary>
@@ -441,6 +442,7 @@ namespace GsaAPI
         GC.KeepAlive(this);
         return (BeamLoadType)type;
       }
+      set { CheckEditability(); Pellenex.Data.CBeamLoad.SetLoadType(Wrapped(), (Pellenex.Data.CBeamLoad.LoadType)value); GC.KeepAlive(this); }
     }
 
     /// <summary>
@@ -529,9 +531,9 @@ namespace GsaAPI
         // relies on matching numeric values.
         switch (value)
         {
-          case Direction.Xx:
-          case Direction.Yy:
-          case Direction.Zz:
+          case Direction.XX:
+          case Direction.YY:
+          case Direction.ZZ:
           case Direction.X:
           case Direction.Y:
           case Direction.Z:
@@ -727,6 +729,7 @@ namespace GsaAPI
         GC.KeepAlive(this);
         return type;
       }
+      set { CheckEditability(); Pellenex.CList.SetEntityType(Pellenex.Data.CLoadBase.GetList((Pellenex.Data.CLoadBase*)Wrapped()), Module1.bss(value)); GC.KeepAlive(this); }
     }
 
     public unsafe int Case

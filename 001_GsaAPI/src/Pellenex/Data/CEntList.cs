@@ -16,7 +16,7 @@ namespace Pellenex.Data {
     [StructLayout(LayoutKind.Sequential, Size=496)]
     [NativeCppClass()]
     [UnsafeValueType()]
-    internal struct CEntList {
+    internal partial struct CEntList {
         private Int64 _FILLER;
         [SpecialName()]
         public static unsafe void ReleaseNativeList(CEntList* list) {

@@ -1,0 +1,30 @@
+// Creates a node, an element and a beam load through the GsaAPI object model, sets their values,
+// and prints what reads back. The load's entity type goes to the engine's selection type and back.
+using System;
+using GsaAPI;
+
+internal static class Program
+{
+  private static void Main()
+  {
+    var node = new Node();
+    node.Position.X = 1.5;
+    node.Position.Y = 2.0;
+    node.Position.Z = -3.25;
+    node.AxisProperty = 2;
+    Console.WriteLine($"Node: position ({node.Position.X}, {node.Position.Y}, {node.Position.Z}), axis {node.AxisProperty}");
+
+    var element = new Element();
+    element.Property = 4;
+    element.Group = 7;
+    element.OrientationAngle = 30.0;
+    Console.WriteLine($"Element: property {element.Property}, group {element.Group}, orientation angle {element.OrientationAngle}");
+
+    var load = new BeamLoad();
+    load.Case = 3;
+    load.EntityList = "1 2 5";
+    Console.WriteLine($"Beam load: case {load.Case}, type {load.Type}, entities {load.EntityType} \"{load.EntityList}\"");
+    load.EntityType = EntityType.Member;
+    Console.WriteLine($"Beam load entity type set to Member reads back {load.EntityType}");
+  }
+}

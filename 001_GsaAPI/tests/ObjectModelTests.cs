@@ -1,0 +1,95 @@
+using System;
+using GsaAPI;
+using Xunit;
+
+public class ObjectModelTests
+{
+  [Fact]
+  public void NodePositionAndPropertiesReadBack()
+  {
+    var node = new Node();
+    node.Position.X = 1.5;
+    node.Position.Z = -3.25;
+    node.AxisProperty = 2;
+    Assert.Equal(1.5, node.Position.X);
+    Assert.Equal(0.0, node.Position.Y);
+    Assert.Equal(-3.25, node.Position.Z);
+    Assert.Equal(2, node.AxisProperty);
+  }
+
+  [Fact]
+  public void TwoNodesKeepTheirOwnValues()
+  {
+    var first = new Node();
+    var second = new Node();
+    first.Position.X = 1.0;
+    second.Position.X = 2.0;
+    Assert.Equal(1.0, first.Position.X);
+    Assert.Equal(2.0, second.Position.X);
+  }
+
+  [Fact]
+  public void ElementValuesReadBack()
+  {
+    var element = new Element();
+    element.Property = 4;
+    element.Group = 7;
+    element.OrientationAngle = 30.0;
+    Assert.Equal(4, element.Property);
+    Assert.Equal(7, element.Group);
+    Assert.Equal(30.0, element.OrientationAngle);
+  }
+
+  [Fact]
+  public void BeamLoadStartsUniformOnElementsAndKeepsItsList()
+  {
+    var load = new BeamLoad();
+    Assert.Equal(BeamLoadType.UNIFORM, load.Type);
+    Assert.Equal(EntityType.Element, load.EntityType);
+    Assert.Equal("", load.EntityList);
+    load.Case = 3;
+    load.EntityList = "1 2 5";
+    load.EntityType = EntityType.Member;
+    Assert.Equal(3, load.Case);
+    Assert.Equal("1 2 5", load.EntityList);
+    Assert.Equal(EntityType.Member, load.EntityType);
+  }
+
+  [Fact]
+  public void NodeLoadRejectsADirectionOutsideTheSix()
+  {
+    var load = new NodeLoad();
+    load.Direction = Direction.YY;
+    Assert.Equal(Direction.YY, load.Direction);
+    Assert.Throws<ArgumentException>(() => load.Direction = Direction.XY);
+    Assert.Equal(Direction.YY, load.Direction);
+  }
+
+  [Fact]
+  public void EndReleaseRejectsNegativeStiffness()
+  {
+    Assert.Throws<ArgumentException>(() => new EndReleaseEntry(-1.0));
+    Assert.Equal(0.0, new EndReleaseEntry(0.0).stiffness);
+  }
+}
+
+public class SelectionTypeMappingTests
+{
+  [Fact]
+  public void EachEntityTypeMapsToItsSelectionTypeAndBack()
+  {
+    foreach (EntityType type in Enum.GetValues(typeof(EntityType)))
+    {
+      Pellenex.SelType selection = Module1.bss(type);
+      Assert.Equal(type.ToString(), selection.ToString());
+      Assert.Equal(type, Module1.bst(selection));
+    }
+  }
+
+  [Fact]
+  public void AnUnknownKindThrowsBothWays()
+  {
+    Assert.Throws<ArgumentException>(() => Module1.bss((EntityType)99));
+    Assert.Throws<ArgumentException>(() => Module1.bst((Pellenex.SelType)99));
+  }
+}

@@ -1,0 +1,63 @@
+// Stand-in for the native runtime and engine pieces that the generated part (Engine.cs) cannot
+// infer from the API's calls: the C++ module-load exceptions, the runtime lock, and native members
+// whose types the calls do not show. Like Engine.cs, it keeps values and computes nothing.
+#pragma warning disable
+
+internal class ModuleLoadException : System.Exception
+{
+  public ModuleLoadException(string message, System.Exception innerException = null) : base(message, innerException) { }
+}
+
+internal class ModuleLoadExceptionHandlerException : ModuleLoadException
+{
+  public ModuleLoadExceptionHandlerException(string message, System.Exception innerException, System.Exception nestedException) : base(message, innerException) { }
+}
+
+internal partial class Module1
+{
+  private static readonly object s_lock = new object();
+  internal static object djr() { return s_lock; }
+}
+
+internal unsafe partial struct sn
+{
+  internal struct _Clear_guard { }
+}
+
+internal static unsafe partial class NativeModule
+{
+  public static GsaAPI.EntityType ToEntityType(Pellenex.SelType type) { return Module1.bst(type); }
+}
+
+namespace Pellenex
+{
+  internal unsafe partial struct CDesignTask
+  {
+    internal enum Objective { }
+  }
+}
+
+namespace Pellenex.Data
+{
+  internal enum LoadPos { }
+
+  internal unsafe partial struct CEntList
+  {
+    public SelType GetEntityType() { return global::Native.Get<SelType>(global::Native.Addr(ref this), "EntityType"); }
+  }
+
+  internal unsafe partial struct CGravityLoad
+  {
+    public CEntList* GetEntityList() { return (CEntList*)global::Native.Ptr(global::Native.Addr(ref this), "EntityList"); }
+  }
+
+  internal unsafe partial struct CSpringProp
+  {
+    public new int GetType() { return global::Native.Get<int>(global::Native.Addr(ref this), "Type"); }
+  }
+
+  internal unsafe partial struct ExportWrapper
+  {
+    public static Pellenex.Util.CNumFormat* COpView_num_format(COpView* view) { return (Pellenex.Util.CNumFormat*)global::Native.Ptr(view, "COpView_num_format"); }
+  }
+}
