@@ -1,4 +1,4 @@
-// Creates a node, an element and a beam load through the GsaAPI object model, sets their values,
+// Creates a node, an element, a 2D property and a beam load through the GsaAPI object model, sets their values,
 // and prints what reads back. The load's entity type goes to the engine's selection type and back.
 using System;
 using GsaAPI;
@@ -19,6 +19,13 @@ internal static class Program
     element.Group = 7;
     element.OrientationAngle = 30.0;
     Console.WriteLine($"Element: property {element.Property}, group {element.Group}, orientation angle {element.OrientationAngle}");
+
+    var property = new Prop2D();
+    property.AxisProperty = 1;
+    property.MaterialGradeProperty = 5;
+    Console.WriteLine($"2D property: axis {property.AxisProperty}, material grade {property.MaterialGradeProperty}");
+    property.Type = Property2D_Type.LOAD;
+    Console.WriteLine($"2D property set to {property.Type} sits on axis {property.AxisProperty}");
 
     var load = new BeamLoad();
     load.Case = 3;

@@ -41,6 +41,20 @@ public class ObjectModelTests
   }
 
   [Fact]
+  public void LoadPanelPropertyStaysOnTheGlobalAxis()
+  {
+    var property = new Prop2D();
+    property.AxisProperty = 2;
+    property.MaterialGradeProperty = 5;
+    Assert.Equal(2, property.AxisProperty);
+    Assert.Equal(5, property.MaterialGradeProperty);
+    property.Type = Property2D_Type.LOAD;
+    Assert.Equal(0, property.AxisProperty);
+    Assert.Throws<ArgumentException>(() => property.AxisProperty = 1);
+    property.AxisProperty = 0;
+  }
+
+  [Fact]
   public void BeamLoadStartsUniformOnElementsAndKeepsItsList()
   {
     var load = new BeamLoad();

@@ -150,11 +150,11 @@ internal static unsafe partial class WrapDesignTaskSteel {
   public static double* getUtilTarget(global::Pellenex.CDesignTask* a0) { return (double*)global::Native.Ptr((void*)a0, "UtilTarget"); }
   public static double* getUtilTargetLower(global::Pellenex.CDesignTask* a0) { return (double*)global::Native.Ptr((void*)a0, "UtilTargetLower"); }
   public static global::Pellenex.CDesignTask.Objective opt_primary(global::Pellenex.CDesignTask* a0) { return global::Native.Get<global::Pellenex.CDesignTask.Objective>((void*)a0, "opt_primary"); }
-  public static void opt_setPrimary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { global::Native.Set((void*)a0, "opt_primary", a1); }
+  public static void opt_setPrimary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { }
   public static global::Pellenex.CDesignTask.Objective opt_secondary(global::Pellenex.CDesignTask* a0) { return global::Native.Get<global::Pellenex.CDesignTask.Objective>((void*)a0, "opt_secondary"); }
-  public static void opt_setSecondary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { global::Native.Set((void*)a0, "opt_secondary", a1); }
+  public static void opt_setSecondary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { }
   public static bool optGroup(global::Pellenex.CDesignTask* a0) { return global::Native.Get<bool>((void*)a0, "optGroup"); }
-  public static void setOptGroup(global::Pellenex.CDesignTask* a0, bool a1) { global::Native.Set((void*)a0, "optGroup", a1); }
+  public static void setOptGroup(global::Pellenex.CDesignTask* a0, bool a1) { global::Native.Set((void*)a0, "OptGroup", a1); }
 }
 }
 internal static unsafe partial class ContainerHelper {
@@ -188,40 +188,40 @@ internal static unsafe partial class Function {
   public static global::Pellenex.Data.PropertyType2d Fsget_Prop2D_Type(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.Data.PropertyType2d>((void*)a0, "Fsget_Prop2D_Type"); }
   public static double* Fsget_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0) { return (double*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod"); }
   public static void Fsset_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod", a1); }
-  public static void Fsdestroy_Prop3D(global::Pellenex.Data.CProp3D* a0) { }
-  public static void Fsset_Prop2D_AxisProperty(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_Type", a1); }
+  public static void Fsset_Prop2D_AxisProperty(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_AxisProperty", a1); }
   public static void Fsset_Prop2D_Type(global::Pellenex.Data.CProp2D* a0, global::Pellenex.Data.PropertyType2d a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_Type", a1); }
+  public static void Fsdestroy_Prop3D(global::Pellenex.Data.CProp3D* a0) { }
   public static double Fsget_Prop2D_InPlaneStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_InPlaneStiffnessMod"); }
   public static int* Fsget_Prop2D_AxisProperty(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_AxisProperty"); }
   public static void Fsset_Prop2D_InPlaneStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_InPlaneStiffnessMod", a1); }
   public static int Fsget_Prop3D_AxisProperty(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Prop3D_AxisProperty"); }
-  public static global::Pellenex.MatType Fsget_Prop2D_MatType(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Prop2D_MatType"); }
   public static void Fsset_Prop3D_AxisProperty(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_AxisProperty", a1); }
+  public static global::Pellenex.MatType Fsget_Prop2D_MatType(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Prop2D_MatType"); }
+  public static global::Pellenex.MatType Fsget_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Prop3D_MatType"); }
+  public static void Fsset_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0, global::Pellenex.MatType a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatType", a1); }
   public static double Fsget_Prop2D_BendingStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_BendingStiffnessMod"); }
   public static void Fsset_Prop2D_MatType(global::Pellenex.Data.CProp2D* a0, global::Pellenex.MatType a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_MatType", a1); }
-  public static global::Pellenex.MatType Fsget_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Prop3D_MatType"); }
-  public static int* Fsget_Prop2D_MatGradeProp(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_MatGradeProp"); }
-  public static void Fsset_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0, global::Pellenex.MatType a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatType", a1); }
-  public static void Fsset_Prop2D_MatGradeProp(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_MatGradeProp", a1); }
   public static int* Fsget_Prop3D_MatGradeProp(global::Pellenex.Data.CProp3D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop3D_MatGradeProp"); }
-  public static int* Fsget_Prop2D_MatAnalProp(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_MatAnalProp"); }
   public static void Fsset_Prop3D_MatGradeProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatGradeProp", a1); }
+  public static int* Fsget_Prop2D_MatGradeProp(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_MatGradeProp"); }
+  public static int Fsget_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Prop3D_MatAnalProp"); }
+  public static void Fsset_Prop2D_MatGradeProp(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_MatGradeProp", a1); }
+  public static void Fsset_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatAnalProp", a1); }
+  public static int* Fsget_Prop2D_MatAnalProp(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_MatAnalProp"); }
   public static void Fsset_Prop2D_BendingStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_BendingStiffnessMod", a1); }
   public static void Fsset_Prop2D_MatAnalProp(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_MatAnalProp", a1); }
-  public static int Fsget_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Prop3D_MatAnalProp"); }
-  public static void Fsset_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatAnalProp", a1); }
-  public static double Fsget_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_ShearStiffnessMod"); }
   public static global::Pellenex.Prop3dType Fsget_Prop3D_Type(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.Prop3dType>((void*)a0, "Fsget_Prop3D_Type"); }
-  public static uint Fsget_Prop2D_Colour(global::Pellenex.NamedEntity* a0) { return global::Native.Get<uint>((void*)a0, "Fsget_Prop2D_Colour"); }
-  public static void Fsset_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_ShearStiffnessMod", a1); }
   public static global::Pellenex.Data.CProp3dMod* Fsget_Prop3D_PropModPtr(global::Pellenex.Data.CProp3D* a0) { return (global::Pellenex.Data.CProp3dMod*)global::Native.Ptr((void*)a0, "Fsget_Prop3D_PropModPtr"); }
+  public static double Fsget_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_ShearStiffnessMod"); }
+  public static uint Fsget_Prop2D_Colour(global::Pellenex.NamedEntity* a0) { return global::Native.Get<uint>((void*)a0, "Fsget_Prop2D_Colour"); }
   public static void Fsdestroy_MatRebar(global::Pellenex.Data.Design.CMatRebar* a0) { }
+  public static void Fsset_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_ShearStiffnessMod", a1); }
   public static double Fsget_Prop2D_VolumeMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_VolumeMod"); }
-  public static void Fsset_Prop2D_VolumeMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_VolumeMod", a1); }
   public static global::Pellenex.Data.CSecGeom* Fsget_Section_Offset(global::Pellenex.Data.CSection* a0, int a1) { return (global::Pellenex.Data.CSecGeom*)global::Native.Ptr((void*)a0, "Fsget_Section_Offset", a1); }
   public static double Fsget_SecGeom_Property(global::Pellenex.Data.CSecGeom* a0, double a1, global::Pellenex.Data.section.Property a2) { return global::Native.Get<double>((void*)a0, "Fsget_SecGeom_Property", a1, a2); }
   public static global::Pellenex.MatType Fsget_Section_MatType(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Section_MatType", a1); }
   public static void Fsset_Section_MatType(global::Pellenex.Data.CSection* a0, global::Pellenex.MatType a1, int a2) { global::Native.Set((void*)a0, "Fsget_Section_MatType", a2, a1); }
+  public static void Fsset_Prop2D_VolumeMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_VolumeMod", a1); }
   public static int Fsget_Section_MatGradeProp(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<int>((void*)a0, "Fsget_Section_MatGradeProp", a1); }
   public static int Fsget_Section_MatAnalProp(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<int>((void*)a0, "Fsget_Section_MatAnalProp", a1); }
   public static int Fsget_Section_Pool(global::Pellenex.Data.CSection* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Section_Pool"); }
@@ -293,9 +293,9 @@ internal unsafe partial class Module1 {
   internal static void bud(ulong a0) { }
   internal static void bue(ulong a0) { }
   internal static void buf(ulong a0) { }
-  internal static void dga(ulong a0) { }
   public static void bsu(global::std.NativeTreeNode* a0, global::std.NativeTreeNode* a1) { }
   public static void bsv(global::std.NativeTreeNode* a0) { }
+  internal static void dga(ulong a0) { }
   public static void bsq(global::std.NativeListLink* a0, global::std.NativeListLink* a1) { }
   public static void bsr(global::std.NativeListLink* a0) { }
   public static void bso(global::std.NativeHandle* a0, global::std.NativeHandle* a1) { }
@@ -309,48 +309,48 @@ internal unsafe partial class Module1 {
   public static void delete(global::Pellenex.CDesignTask* a0, ulong a1) { }
   public static void dsy(global::Pellenex.Data.CMember* a0) { }
   public static void delete(global::Pellenex.Data.CMember* a0, ulong a1) { }
-  public static void delete(void* a0, ulong a1) { }
   public static double dtf(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtf"); }
   public static void dte(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtf", a1); }
   public static double dtd(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtd"); }
+  public static void delete(void* a0, ulong a1) { }
   public static void dtc(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtd", a1); }
   public static double dtb(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtb"); }
   public static void dta(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtb", a1); }
   internal static uint __scrt_native_dllmain_reason;
+  public static global::Pellenex.Data.CFaceLoadBase.Load2D dyr(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Data.CFaceLoadBase.Load2D>((void*)a0, "dyr"); }
+  public static void dyq(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Data.CFaceLoadBase.Load2D a1) { global::Native.Set((void*)a0, "dyr", a1); }
+  public static int dyp(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dyp"); }
+  public static void dyo(global::Pellenex.Data.CFaceLoadBase* a0, int a1) { global::Native.Set((void*)a0, "dyp", a1); }
   internal static bool dij() { return global::Native.Get<bool>(null, "dij"); }
   internal static bool bei;
   internal static bool dik() { return global::Native.Get<bool>(null, "dik"); }
   internal static bool beo;
   internal static bool beg;
+  public static bool dyn(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<bool>((void*)a0, "dyn"); }
   internal static int bek;
   internal static int beb;
   internal static bool bem;
+  public static void dym(global::Pellenex.Data.CFaceLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "dyn", a1); }
   internal static void din() { }
-  public static global::Pellenex.Data.CFaceLoadBase.Load2D dyr(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Data.CFaceLoadBase.Load2D>((void*)a0, "dyr"); }
-  public static void dyq(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Data.CFaceLoadBase.Load2D a1) { global::Native.Set((void*)a0, "dyr", a1); }
+  public static global::Pellenex.Direction dyl(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "dyl"); }
   internal static void _app_exit_callback() { }
   internal static void _exit_callback() { }
   internal static bool bel;
   internal static void _cexit() { }
-  public static int dyp(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dyp"); }
-  public static void dyo(global::Pellenex.Data.CFaceLoadBase* a0, int a1) { global::Native.Set((void*)a0, "dyp", a1); }
-  public static bool dyn(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<bool>((void*)a0, "dyn"); }
+  public static void dyk(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "dyl", a1); }
   internal static int bej;
   internal static void dje() { }
-  public static void dym(global::Pellenex.Data.CFaceLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "dyn", a1); }
-  public static global::Pellenex.Direction dyl(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "dyl"); }
-  public static void dyk(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "dyl", a1); }
   internal static void* bfc;
   internal static void djq(object a0) { }
   internal static int bfd;
   internal static void djs() { }
-  public static double dzh(global::Pellenex.Data.CSpringProp* a0) { return global::Native.Get<double>((void*)a0, "dzh"); }
-  public static void dzi(global::Pellenex.Data.CSpringProp* a0, double a1) { global::Native.Set((void*)a0, "dzh", a1); }
   internal static delegate*<void>* bfa;
   internal static delegate*<void>* EncodePointer(void* a0) { return (delegate*<void>*)global::Native.Ptr((void*)a0, "EncodePointer"); }
   internal static ulong bfb;
   internal static delegate*<void>* __onexitbegin_app_domain;
   internal static int __exit_list_size_app_domain;
+  public static double dzh(global::Pellenex.Data.CSpringProp* a0) { return global::Native.Get<double>((void*)a0, "dzh"); }
+  public static void dzi(global::Pellenex.Data.CSpringProp* a0, double a1) { global::Native.Set((void*)a0, "dzh", a1); }
   public static void dvh(global::Pellenex.Data.CMember* a0) { }
   public static int eew(global::Pellenex.Data.CMember* a0) { return global::Native.Get<int>((void*)a0, "eew"); }
   public static void eev(global::Pellenex.Data.CMember* a0, int a1) { global::Native.Set((void*)a0, "eew", a1); }
@@ -432,71 +432,71 @@ internal unsafe partial class Module1 {
   internal static global::Progress bed;
   internal static global::Progress bep;
   internal static global::Progress bef;
+  public static void ebu(global::Pellenex.Data.COffset* a0, int a1, bool a2) { global::Native.Set((void*)a0, "eaw", a2, a1); }
   internal static void djb(global::LanguageSupport* a0) { }
-  public static void dwk(global::Pellenex.Data.CFaceThermalLoad* a0) { }
   internal static delegate*<void>* bfe;
   internal static delegate*<void>* __onexitend_app_domain;
-  public static void ebu(global::Pellenex.Data.COffset* a0, int a1, bool a2) { global::Native.Set((void*)a0, "eaw", a2, a1); }
+  public static void dwk(global::Pellenex.Data.CFaceThermalLoad* a0) { }
   public static bool dtp(global::Pellenex.Data.CRestraint* a0, int a1, bool a2) { return global::Native.Get<bool>((void*)a0, "dtp", a1, a2); }
   public static global::Pellenex.Data.CRestraint* dts(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dts", a1); }
   public static void dtr(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { global::Native.Set((void*)a0, "dts", a2, a1); }
-  public static void dtn(global::Pellenex.Data.CRestraint* a0) { }
   public static global::ATL.AtlBlock8* dki(global::Pellenex.NamedEntity* a0) { return (global::ATL.AtlBlock8*)global::Native.Ptr((void*)a0, "dki"); }
   public static sbyte* dkl(global::ATL.AtlBlock8* a0) { return global::Native.Str((void*)a0, "dkl"); }
   public static void dqw(global::Pellenex.NamedEntity* a0, uint a1) { }
-  public static void dsx(global::Pellenex.Data.CElement* a0) { }
   public static int duv(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "duv"); }
   public static void duu(global::Pellenex.Data.CElement* a0, int a1) { global::Native.Set((void*)a0, "duv", a1); }
   public static int dut(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "dut"); }
   public static void dus(global::Pellenex.Data.CElement* a0, int a1) { global::Native.Set((void*)a0, "dut", a1); }
-  public static double edy(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edy"); }
   public static global::Pellenex.ElementType dur(global::Pellenex.Data.CElement* a0) { return global::Native.Get<global::Pellenex.ElementType>((void*)a0, "dur"); }
-  public static void dui(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edy", a1); }
+  public static void dsx(global::Pellenex.Data.CElement* a0) { }
   public static void duq(global::Pellenex.Data.CElement* a0, global::Pellenex.ElementType a1) { global::Native.Set((void*)a0, "dur", a1); }
-  public static double edx(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edx"); }
-  public static void duh(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edx", a1); }
   public static int dun(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "dun"); }
   public static void dum(global::Pellenex.Data.CElement* a0, int a1) { global::Native.Set((void*)a0, "dun", a1); }
-  public static double* edw(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edw"); }
-  public static void dug(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edw", a1); }
   public static double dul(global::Pellenex.Data.CElement* a0) { return global::Native.Get<double>((void*)a0, "dul"); }
   public static void duk(global::Pellenex.Data.CElement* a0, double a1) { global::Native.Set((void*)a0, "dul", a1); }
-  public static double* edv(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edv"); }
   public static global::Pellenex.Data.COffset* duj(global::Pellenex.Data.CElement* a0) { return (global::Pellenex.Data.COffset*)global::Native.Ptr((void*)a0, "duj"); }
-  public static void duf(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edv", a1); }
+  public static void dui(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
+  public static void duh(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
+  public static void dug(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
+  public static void duf(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
   public static bool duc(global::Pellenex.Data.CElement* a0) { return global::Native.Get<bool>((void*)a0, "duc"); }
   public static void dub(global::Pellenex.Data.CElement* a0, bool a1) { global::Native.Set((void*)a0, "duc", a1); }
   public static void dvq(global::Pellenex.Data.Design.CMatFabric* a0) { }
+  public static void dtn(global::Pellenex.Data.CRestraint* a0) { }
   public static void dyb(global::Pellenex.Data.CFaceLoad* a0) { }
+  public static double edy(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edy"); }
+  public static double edx(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edx"); }
   public static int dnn(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dnn"); }
-  public static void dvs(global::Pellenex.Data.CFaceLoad* a0) { }
+  public static double* edw(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edw"); }
   public static void dnm(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "dnn", a1); }
+  public static double* edv(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edv"); }
+  public static void dvs(global::Pellenex.Data.CFaceLoad* a0) { }
   public static void dys(global::Pellenex.Data.CFaceThermalLoad* a0) { }
-  public static global::Pellenex.Geometry.CVector2d* dyj(global::Pellenex.Data.CFaceLoadBase* a0) { return (global::Pellenex.Geometry.CVector2d*)global::Native.Ptr((void*)a0, "dyj"); }
   public static double dud(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1) { return global::Native.Get<double>((void*)a0, "dud", a1); }
   public static void duf(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1, double a2) { global::Native.Set((void*)a0, "dud", a2, a1); }
+  public static global::Pellenex.Geometry.CVector2d* dyj(global::Pellenex.Data.CFaceLoadBase* a0) { return (global::Pellenex.Geometry.CVector2d*)global::Native.Ptr((void*)a0, "dyj"); }
   public static double dyv(global::Pellenex.Data.CFaceThermalLoad* a0, int a1) { return global::Native.Get<double>((void*)a0, "dyv", a1); }
-  public static void dxa(global::Pellenex.Data.Design.CMatFrp* a0) { }
   public static void dyu(global::Pellenex.Data.CFaceThermalLoad* a0, int a1, double a2) { global::Native.Set((void*)a0, "dyv", a2, a1); }
+  public static void dxa(global::Pellenex.Data.Design.CMatFrp* a0) { }
   public static void ets(global::Pellenex.GsaAnalysisManager.CStartupController* a0) { }
   public static void ett(global::Pellenex.GwDat.CStartupController* a0) { }
   public static void efv(global::Pellenex.Data.CNodeLoad* a0) { }
   public static void dqg(global::Pellenex.NamedEntity* a0, uint a1) { }
-  public static void ecp(global::Pellenex.Data.CRestraint* a0) { }
-  public static void dtm(global::Pellenex.Data.CRestraint* a0, int a1) { }
   public static global::Pellenex.Data.COffset* eeg(global::Pellenex.Data.CMember* a0) { return (global::Pellenex.Data.COffset*)global::Native.Ptr((void*)a0, "eeg"); }
   public static void dwr(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
   public static void dwq(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
   public static void dwp(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
   public static void dwo(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
   public static void eee(global::Pellenex.Data.COffset* a0, int a1, bool a2) { }
-  public static void eco(global::Pellenex.Data.CRestraint* a0) { }
   public static global::Pellenex.Data.CMember.RestraintOption edj(global::Pellenex.Data.CMember* a0) { return global::Native.Get<global::Pellenex.Data.CMember.RestraintOption>((void*)a0, "edj"); }
   public static global::Pellenex.Data.CRestraint* dwb(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dwb", a1); }
   public static void dwa(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { }
   public static global::Pellenex.CMemberInternalRestraint* dwf(global::Pellenex.Data.CMember* a0) { return (global::Pellenex.CMemberInternalRestraint*)global::Native.Ptr((void*)a0, "dwf"); }
   public static void dvs(global::Pellenex.Data.CMember* a0, global::Pellenex.CMemberInternalRestraint* a1) { global::Native.Set((void*)a0, "edj", a1); }
   public static void edi(global::Pellenex.Data.CMember* a0, global::Pellenex.Data.CMember.RestraintOption a1) { global::Native.Set((void*)a0, "edj", a1); }
+  public static void ecp(global::Pellenex.Data.CRestraint* a0) { }
+  public static void dtm(global::Pellenex.Data.CRestraint* a0, int a1) { }
+  public static void eco(global::Pellenex.Data.CRestraint* a0) { }
   public static void dyw(global::Pellenex.Data.CFaceThermalLoad* a0, global::Pellenex.Data.CFaceThermalLoad.ThermalType a1) { }
   internal static int bdc;
   internal static int bdi;
@@ -537,9 +537,9 @@ internal static unsafe partial class NativeMemory {
   public static void Delete(void* a0, ulong a1) { }
 }
 internal static unsafe partial class NativeMethods {
-  public static void delete(void* a0, ulong a1) { }
   public static void DestroyUnit(global::Pellenex.Data.CUnit* a0) { }
   public static void DestroyEntList(global::Pellenex.Data.CEntList* a0) { }
+  public static void delete(void* a0, ulong a1) { }
   public static void msclr_interop_FreeNativeString(void* a0) { }
   public static void StandardLibrary_NativeVectorStorage_copy(global::StandardLibrary.NativeVectorStorage* a0, global::StandardLibrary.NativeVectorStorage* a1) { }
   public static void StandardLibrary_NativeVectorStorage_destroy(global::StandardLibrary.NativeVectorStorage* a0) { }
@@ -589,13 +589,13 @@ internal unsafe partial struct CBeamLoad {
   public static void SetAxisId(global::Pellenex.Data.CBeamLoad* a0, int a1) { global::Native.Set((void*)a0, "AxisId", a1); }
   public static bool IsProjected(global::Pellenex.Data.CBeamLoad* a0) { return global::Native.Get<bool>((void*)a0, "Projected"); }
   public static void SetProjected(global::Pellenex.Data.CBeamLoad* a0, bool a1) { global::Native.Set((void*)a0, "Projected", a1); }
-  public static void Destroy(global::Pellenex.Data.CBeamLoad* a0) { }
   public static double GetPosition(global::Pellenex.Data.CBeamLoad* a0, int a1) { return global::Native.Get<double>((void*)a0, "Position", a1); }
   public static void SetPosition(global::Pellenex.Data.CBeamLoad* a0, int a1, double a2) { global::Native.Set((void*)a0, "Position", a2, a1); }
   public static global::Pellenex.Direction GetDirection(global::Pellenex.Data.CBeamLoad* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "Direction"); }
   public static void SetDirection(global::Pellenex.Data.CBeamLoad* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "Direction", a1); }
   public static double GetValue(global::Pellenex.Data.CBeamLoad* a0, int a1) { return global::Native.Get<double>((void*)a0, "Value", a1); }
   public static void SetValue(global::Pellenex.Data.CBeamLoad* a0, int a1, double a2) { global::Native.Set((void*)a0, "Value", a2, a1); }
+  public static void Destroy(global::Pellenex.Data.CBeamLoad* a0) { }
 internal enum LoadType {  }
 }
 }
@@ -679,7 +679,7 @@ internal unsafe partial struct CGridLoadBase {
   public void SetGridSurface(int a0) { global::Native.Set(global::Native.Addr(ref this), "GridSurface", a0); }
   public int GetLoadDirection() { return global::Native.Get<int>(global::Native.Addr(ref this), "LoadDirection"); }
   public void SetLoadDirection(global::Pellenex.Direction a0) { global::Native.Set(global::Native.Addr(ref this), "LoadDirection", a0); }
-  public static void SetIsProjected(global::Pellenex.Data.CGridLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "Projected", a1); }
+  public static void SetIsProjected(global::Pellenex.Data.CGridLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "IsProjected", a1); }
   public static bool IsProjected(global::Pellenex.Data.CGridLoadBase* a0) { return global::Native.Get<bool>((void*)a0, "Projected"); }
   public static int GetCase(global::Pellenex.Data.CGridLoadBase* a0) { return global::Native.Get<int>((void*)a0, "Case"); }
   public static void SetCase(global::Pellenex.Data.CGridLoadBase* a0, int a1) { global::Native.Set((void*)a0, "Case", a1); }
@@ -716,8 +716,8 @@ internal unsafe partial struct CGridPointLoad {
 }
 namespace Pellenex.Data {
 internal unsafe partial struct CGridSurface {
-  public void Destruct() { }
   public int GetGridPlane() { return global::Native.Get<int>(global::Native.Addr(ref this), "GridPlane"); }
+  public void Destruct() { }
   public void SetGridPlane(int a0) { global::Native.Set(global::Native.Addr(ref this), "GridPlane", a0); }
   public double GetDirection() { return global::Native.Get<double>(global::Native.Addr(ref this), "Direction"); }
   public void SetDirection(double a0) { global::Native.Set(global::Native.Addr(ref this), "Direction", a0); }
@@ -735,7 +735,7 @@ internal unsafe partial struct CGridSurface {
 namespace Pellenex.Data {
 internal unsafe partial struct CLoadBase {
   public static int Get_iCase(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "Get_iCase"); }
-  public static void Set_iCase(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "Get_iCase", a1); }
+  public static void Set_iCase(global::Pellenex.Data.CLoadBase* a0, int a1) { }
   public static int GetLoadCase(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "LoadCase"); }
   public static void SetLoadCase(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "LoadCase", a1); }
   public static int GetList(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "List"); }
@@ -771,7 +771,7 @@ internal unsafe partial struct CNode {
 namespace Pellenex.Data {
 internal unsafe partial struct CNodeLoad {
   public static int GetEffectiveAxisProperty(global::Pellenex.Data.CNodeLoad* a0) { return global::Native.Get<int>((void*)a0, "EffectiveAxisProperty"); }
-  public static void SetAxis(global::Pellenex.Data.CNodeLoad* a0, int a1) { global::Native.Set((void*)a0, "EffectiveAxisProperty", a1); }
+  public static void SetAxis(global::Pellenex.Data.CNodeLoad* a0, int a1) { global::Native.Set((void*)a0, "Axis", a1); }
   public static global::Pellenex.Direction GetDirection(global::Pellenex.Data.CNodeLoad* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "Direction"); }
   public static void SetDirection(global::Pellenex.Data.CNodeLoad* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "Direction", a1); }
   public static double GetValue(global::Pellenex.Data.CNodeLoad* a0) { return global::Native.Get<double>((void*)a0, "Value"); }
@@ -835,14 +835,14 @@ internal unsafe partial struct CSpringProp {
   public static void Destroy(global::Pellenex.Data.CSpringProp* a0) { }
   public static void create_this(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Data.SpringType a1) { }
   public static double get_DampingRatio(global::Pellenex.Data.CSpringProp* a0) { return global::Native.Get<double>((void*)a0, "get_DampingRatio"); }
-  public static void set_DampingRatio(global::Pellenex.Data.CSpringProp* a0, double a1) { global::Native.Set((void*)a0, "get_DampingRatio", a1); }
+  public static void set_DampingRatio(global::Pellenex.Data.CSpringProp* a0, double a1) { }
   public double GetValue(global::Pellenex.Direction a0) { return global::Native.Get<double>(global::Native.Addr(ref this), "Value", a0); }
   public double SetValue(global::Pellenex.Direction a0, double a1) { return global::Native.Get<double>(global::Native.Addr(ref this), "Value", a0, a1); }
   public int* GetPropPtr(global::Pellenex.Direction a0) { return (int*)global::Native.Ptr(global::Native.Addr(ref this), "PropPtr", a0); }
   public double GetStiffness(global::Pellenex.Direction a0) { return global::Native.Get<double>(global::Native.Addr(ref this), "Stiffness", a0); }
   public void SetStiffness(global::Pellenex.Direction a0, double a1) { global::Native.Set(global::Native.Addr(ref this), "Stiffness", a1, a0); }
   public static double get_Stiffness(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1) { return global::Native.Get<double>((void*)a0, "get_Stiffness", a1); }
-  public static void set_Stiffness(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1, double a2) { global::Native.Set((void*)a0, "get_Stiffness", a2, a1); }
+  public static void set_Stiffness(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1, double a2) { }
 }
 }
 namespace Pellenex.Data {
@@ -887,16 +887,16 @@ namespace Pellenex.Data {
 internal unsafe partial struct ExportWrapper {
   public static void Delete(void* a0, ulong a1) { }
   public static int CUnit_get_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1) { return global::Native.Get<int>((void*)a0, "CUnit_get_suffix", a1); }
-  public static void CUnit_set_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1, int a2) { global::Native.Set((void*)a0, "CUnit_get_suffix", a2, a1); }
+  public static void CUnit_set_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1, int a2) { }
   public static void CEdgeLoad_set_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1, double a2) { }
   public static int CLoadBase_case(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "CLoadBase_case"); }
-  public static void CLoadBase_set_case_int(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "CLoadBase_case", a1); }
+  public static void CLoadBase_set_case_int(global::Pellenex.Data.CLoadBase* a0, int a1) { }
   public static int CLoadBase_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1) { return global::Native.Get<int>((void*)a0, "CLoadBase_int_prop", a1); }
-  public static void CLoadBase_set_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1, int a2) { global::Native.Set((void*)a0, "CLoadBase_int_prop", a2, a1); }
+  public static void CLoadBase_set_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1, int a2) { }
   public static global::Pellenex.Direction CLoadBase_direction(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "CLoadBase_direction"); }
-  public static void CLoadBase_set_direction(global::Pellenex.Data.CLoadBase* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "CLoadBase_direction", a1); }
+  public static void CLoadBase_set_direction(global::Pellenex.Data.CLoadBase* a0, global::Pellenex.Direction a1) { }
   public static int CEdgeLoad_edge(global::Pellenex.Data.CEdgeLoad* a0) { return global::Native.Get<int>((void*)a0, "CEdgeLoad_edge"); }
-  public static void CEdgeLoad_set_edge(global::Pellenex.Data.CEdgeLoad* a0, int a1) { global::Native.Set((void*)a0, "CEdgeLoad_edge", a1); }
+  public static void CEdgeLoad_set_edge(global::Pellenex.Data.CEdgeLoad* a0, int a1) { }
   public static double CEdgeLoad_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1) { return global::Native.Get<double>((void*)a0, "CEdgeLoad_uni_val", a1); }
   public static void CNumFormat_set_num_format(global::Pellenex.Util.CNumFormat* a0, global::Pellenex.Util.NumFormat a1) { }
   public static void CNumFormat_set_limiting_val(global::Pellenex.Util.CNumFormat* a0, double a1) { }
@@ -908,65 +908,65 @@ internal unsafe partial struct ExportWrapper {
   public static int CNumFormat_get_decimal_precision(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<int>((void*)a0, "CNumFormat_get_decimal_precision"); }
   public static int CNumFormat_get_sci_sig_fig(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<int>((void*)a0, "CNumFormat_get_sci_sig_fig"); }
   public static double CNumFormat_get_limiting_val(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<double>((void*)a0, "CNumFormat_get_limiting_val"); }
-  public static void LoadPanel_destruct(global::Pellenex.Data.LoadPanel* a0) { }
-  public static void CEdgeLoad_destruct(global::Pellenex.Data.CEdgeLoad* a0) { }
   public static void COpView_update_op_data(global::Pellenex.Data.COpView* a0, int a1) { }
   public static void COpView_set_summary_off(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static void COpView_set_table_and_summary(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void LoadPanel_destruct(global::Pellenex.Data.LoadPanel* a0) { }
   public static bool COpView_by_case(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_case"); }
-  public static void COpView_set_by_case(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_by_case", a1); }
+  public static void COpView_set_by_case(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_by_group(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_group"); }
-  public static void COpView_set_by_group(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_by_group", a1); }
+  public static void COpView_set_by_group(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_by_property(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_property"); }
-  public static void COpView_set_by_property(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_by_property", a1); }
+  public static void COpView_set_by_property(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_omit_notes(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_omit_notes"); }
-  public static void COpView_set_omit_notes(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_omit_notes", a1); }
   public static void NamedEntity_set_colour(global::Pellenex.NamedEntity* a0, uint a1) { }
+  public static void COpView_set_omit_notes(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_is_table_off(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_table_off"); }
-  public static void COpView_set_table_off(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_is_table_off", a1); }
   public static int LoadPanel_prop_ref(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<int>((void*)a0, "LoadPanel_prop_ref"); }
+  public static void COpView_set_table_off(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_is_summary_off(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_summary_off"); }
-  public static void LoadPanel_set_prop_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { global::Native.Set((void*)a0, "LoadPanel_prop_ref", a1); }
-  public static bool COpView_is_auto_disp(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_auto_disp"); }
+  public static void LoadPanel_set_prop_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { }
   public static int LoadPanel_grp_ref(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<int>((void*)a0, "LoadPanel_grp_ref"); }
-  public static void COpView_set_auto_disp(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_is_auto_disp", a1); }
+  public static bool COpView_is_auto_disp(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_auto_disp"); }
+  public static void COpView_set_auto_disp(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void LoadPanel_set_grp_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { }
   public static bool COpView_is_auto_force(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_auto_force"); }
-  public static void LoadPanel_set_grp_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { global::Native.Set((void*)a0, "LoadPanel_grp_ref", a1); }
-  public static void COpView_set_auto_force(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_is_auto_force", a1); }
   public static double LoadPanel_orient_angle(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<double>((void*)a0, "LoadPanel_orient_angle"); }
+  public static void COpView_set_auto_force(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void LoadPanel_set_orient_angle(global::Pellenex.Data.LoadPanel* a0, double a1) { }
   public static bool COpView_detailed_truss_results(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_detailed_truss_results"); }
-  public static void COpView_set_detailed_truss_results(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_detailed_truss_results", a1); }
-  public static void LoadPanel_set_orient_angle(global::Pellenex.Data.LoadPanel* a0, double a1) { global::Native.Set((void*)a0, "LoadPanel_orient_angle", a1); }
-  public static bool COpView_centre_values(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_centre_values"); }
+  public static void COpView_set_detailed_truss_results(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool LoadPanel_dummy(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<bool>((void*)a0, "LoadPanel_dummy"); }
-  public static void COpView_set_centre_values(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_centre_values", a1); }
-  public static void LoadPanel_set_dummy(global::Pellenex.Data.LoadPanel* a0, bool a1) { global::Native.Set((void*)a0, "LoadPanel_dummy", a1); }
+  public static bool COpView_centre_values(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_centre_values"); }
+  public static void LoadPanel_set_dummy(global::Pellenex.Data.LoadPanel* a0, bool a1) { }
+  public static void COpView_set_centre_values(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_element_averaging(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_element_averaging"); }
-  public static void COpView_set_element_averaging(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_element_averaging", a1); }
+  public static void COpView_set_element_averaging(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_include_name(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_include_name"); }
-  public static void COpView_set_include_name(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_include_name", a1); }
+  public static void COpView_set_include_name(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_with_message1_numbers(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_with_message1_numbers"); }
-  public static void COpView_set_with_message1_numbers(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_with_message1_numbers", a1); }
+  public static void COpView_set_with_message1_numbers(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_with_message1_names(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_with_message1_names"); }
-  public static void COpView_set_with_message1_names(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_with_message1_names", a1); }
+  public static void COpView_set_with_message1_names(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_envelope_subject_only(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_envelope_subject_only"); }
-  public static void COpView_set_envelope_subject_only(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_envelope_subject_only", a1); }
+  public static void COpView_set_envelope_subject_only(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_one_row_entity(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_one_row_entity"); }
-  public static void COpView_set_one_row_entity(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_one_row_entity", a1); }
+  public static void COpView_set_one_row_entity(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_repeat_columns(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_repeat_columns"); }
-  public static void COpView_set_repeat_columns(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_repeat_columns", a1); }
+  public static void COpView_set_repeat_columns(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static global::Pellenex.Data.CUnit* COpView_units(global::Pellenex.Data.COpView* a0) { return (global::Pellenex.Data.CUnit*)global::Native.Ptr((void*)a0, "COpView_units"); }
-  public static void COpView_set_units(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.CUnit* a1) { global::Native.Set((void*)a0, "COpView_units", a1); }
+  public static void COpView_set_units(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.CUnit* a1) { }
   public static int COpView_sys_type(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_sys_type"); }
-  public static void COpView_set_sys_type(global::Pellenex.Data.COpView* a0, int a1) { global::Native.Set((void*)a0, "COpView_sys_type", a1); }
+  public static void COpView_set_sys_type(global::Pellenex.Data.COpView* a0, int a1) { }
   public static global::Pellenex.Data.El2DLayer COpView_el_2d_layer(global::Pellenex.Data.COpView* a0) { return global::Native.Get<global::Pellenex.Data.El2DLayer>((void*)a0, "COpView_el_2d_layer"); }
-  public static void COpView_set_el_2d_layer(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.El2DLayer a1) { global::Native.Set((void*)a0, "COpView_el_2d_layer", a1); }
+  public static void COpView_set_el_2d_layer(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.El2DLayer a1) { }
   public static int COpView_disp_points(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_disp_points"); }
-  public static void COpView_set_disp_points(global::Pellenex.Data.COpView* a0, int a1) { global::Native.Set((void*)a0, "COpView_disp_points", a1); }
+  public static void COpView_set_disp_points(global::Pellenex.Data.COpView* a0, int a1) { }
   public static int COpView_force_points(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_force_points"); }
-  public static void COpView_set_force_points(global::Pellenex.Data.COpView* a0, int a1) { global::Native.Set((void*)a0, "COpView_force_points", a1); }
-  public static void COpView_set_num_format(global::Pellenex.Data.COpView* a0, global::Pellenex.Util.CNumFormat* a1) { global::Native.Set((void*)a0, "COpView_num_format", a1); }
+  public static void COpView_set_force_points(global::Pellenex.Data.COpView* a0, int a1) { }
+  public static void COpView_set_num_format(global::Pellenex.Data.COpView* a0, global::Pellenex.Util.CNumFormat* a1) { }
   public static int COpView_size(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_size"); }
+  public static void CEdgeLoad_destruct(global::Pellenex.Data.CEdgeLoad* a0) { }
   public static global::Pellenex.Data.COpView.SOpData* COpView_op_data(global::Pellenex.Data.COpView* a0, int a1) { return (global::Pellenex.Data.COpView.SOpData*)global::Native.Ptr((void*)a0, "COpView_op_data", a1); }
   public static int CLoadBase_upcast_NamedEntity(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "CLoadBase_upcast_NamedEntity"); }
   public static sbyte* NamedEntity_name(int a0) { return global::Native.Str(null, "NamedEntity_name", a0); }
@@ -987,9 +987,6 @@ internal enum Level { kAbove, kBelow }
 namespace Pellenex.Data {
 internal unsafe partial struct LoadPanel {
 }
-}
-namespace Pellenex.Data {
-internal enum PropertyType2d { LOAD }
 }
 namespace Pellenex.Data.section {
 internal enum Property { ANGLE, AREA, C, E_Area, E_Iyy, E_Izz, E_J, E_Ky, E_Kz, E_Volume, IUU, IVV, IYY, IYZ, IZZ, J, KUU, KVV, KYY, KZZ, RY, RZ, SURFACE_AREA_PER_LENGTH, VOLUME_PER_LEN, ZPY, ZPZ, ZY, ZZ }
@@ -1091,8 +1088,8 @@ internal enum ModStress {  }
 namespace Pellenex {
 internal unsafe partial struct NamedEntity {
   public global::ATL.AtlBlock8* GetName() { return (global::ATL.AtlBlock8*)global::Native.Ptr(global::Native.Addr(ref this), "Name"); }
-  public void Destroy() { }
   public void Destruct() { }
+  public void Destroy() { }
   public static void set_Colour(global::Pellenex.NamedEntity* a0, uint a1) { }
   public static int Name(global::Pellenex.NamedEntity* a0) { return global::Native.Get<int>((void*)a0, "Name"); }
 }

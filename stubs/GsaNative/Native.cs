@@ -34,14 +34,22 @@ internal static unsafe class Native
   {
     if (!s_values.TryGetValue(Key(id, key, index), out object v) || v == null) return default(T);
     if (v is T t) return t;
+    if (v is IntPtr block && typeof(T).IsPrimitive) return (T)Marshal.PtrToStructure(block, typeof(T));
     if (typeof(T).IsEnum) return (T)Enum.ToObject(typeof(T), System.Convert.ToInt64(v));
     if (v is Enum) v = System.Convert.ToInt64(v);
     if (v is IConvertible) return (T)System.Convert.ChangeType(v, typeof(T));
     return default(T);
   }
 
-  public static void Set(void* id, string key, object value, params object[] index) =>
-    s_values[Key(id, key, index)] = value;
+  // A value set where a pointer member was read goes into that member's memory, so the pointer sees it.
+  public static void Set(void* id, string key, object value, params object[] index)
+  {
+    string k = Key(id, key, index);
+    if (value != null && value.GetType().IsPrimitive && s_values.TryGetValue(k, out object v) && v is IntPtr block)
+      Marshal.StructureToPtr(value, block, false);
+    else
+      s_values[k] = value;
+  }
 
   public static void Set(void* id, string key, void* value, params object[] index) =>
     s_values[Key(id, key, index)] = (IntPtr)value;
@@ -58,6 +66,7 @@ internal static unsafe class Native
     string k = Key(id, key, index);
     if (s_values.TryGetValue(k, out object v) && v is IntPtr p) return (void*)p;
     void* block = New();
+    if (v != null && v.GetType().IsPrimitive) Marshal.StructureToPtr(v, (IntPtr)block, false);
     s_values[k] = (IntPtr)block;
     return block;
   }

@@ -41,6 +41,9 @@ namespace Pellenex.Data
 {
   internal enum LoadPos { }
 
+  // Zero is a property with no type set; the API's Property2D_Type uses the same numbers.
+  internal enum PropertyType2d { LOAD = 1 }
+
   internal unsafe partial struct CEntList
   {
     public SelType GetEntityType() { return global::Native.Get<SelType>(global::Native.Addr(ref this), "EntityType"); }

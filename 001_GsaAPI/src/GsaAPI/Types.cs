@@ -11,7 +11,7 @@ namespace GsaAPI
   public enum NumberType { Engineering, Scientific }
   public enum OutputTable { }
   public enum Prop2DModifierOptionType { BY, TO }
-  public enum Property2D_Type { LOAD }
+  public enum Property2D_Type { LOAD = 1 }
   public enum Property3D_Type { }
   public enum RotationalRestraint { Full, None, Partial }
   public enum SectionModifierOptionType { BY }
