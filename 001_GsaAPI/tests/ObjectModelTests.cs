@@ -70,6 +70,23 @@ public class ObjectModelTests
   }
 
   [Fact]
+  public void EachLoadKeepsItsOwnEntityList()
+  {
+    var first = new BeamLoad();
+    var second = new BeamLoad();
+    var face = new FaceLoad();
+    first.EntityList = "1 2";
+    second.EntityList = "7";
+    second.EntityType = EntityType.Member;
+    Assert.Equal("1 2", first.EntityList);
+    Assert.Equal(EntityType.Element, first.EntityType);
+    Assert.Equal(EntityType.Element, face.EntityType);
+    Assert.Equal("", face.EntityList);
+    face.EntityType = EntityType.Member;
+    Assert.Equal(EntityType.Member, face.EntityType);
+  }
+
+  [Fact]
   public void NodeLoadRejectsADirectionOutsideTheSix()
   {
     var load = new NodeLoad();

@@ -185,8 +185,8 @@ internal static unsafe partial class Function {
   public static sbyte* Fsget_String_Buffer(global::ATL.AtlBlock8* a0) { return global::Native.Str((void*)a0, "Fsget_String_Buffer"); }
   public static void Fsdestroy_Prop2D(global::Pellenex.Data.CProp2D* a0) { }
   public static void Fsset_NamedEntity_Colour(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Fsget_NamedEntity_Colour", a1); }
-  public static global::Pellenex.Data.PropertyType2d Fsget_Prop2D_Type(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.Data.PropertyType2d>((void*)a0, "Fsget_Prop2D_Type"); }
   public static double* Fsget_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0) { return (double*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod"); }
+  public static global::Pellenex.Data.PropertyType2d Fsget_Prop2D_Type(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.Data.PropertyType2d>((void*)a0, "Fsget_Prop2D_Type"); }
   public static void Fsset_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod", a1); }
   public static void Fsset_Prop2D_AxisProperty(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_AxisProperty", a1); }
   public static void Fsset_Prop2D_Type(global::Pellenex.Data.CProp2D* a0, global::Pellenex.Data.PropertyType2d a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_Type", a1); }
@@ -194,28 +194,28 @@ internal static unsafe partial class Function {
   public static double Fsget_Prop2D_InPlaneStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_InPlaneStiffnessMod"); }
   public static int* Fsget_Prop2D_AxisProperty(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_AxisProperty"); }
   public static void Fsset_Prop2D_InPlaneStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_InPlaneStiffnessMod", a1); }
-  public static int Fsget_Prop3D_AxisProperty(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Prop3D_AxisProperty"); }
-  public static void Fsset_Prop3D_AxisProperty(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_AxisProperty", a1); }
   public static global::Pellenex.MatType Fsget_Prop2D_MatType(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Prop2D_MatType"); }
-  public static global::Pellenex.MatType Fsget_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Prop3D_MatType"); }
-  public static void Fsset_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0, global::Pellenex.MatType a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatType", a1); }
   public static double Fsget_Prop2D_BendingStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_BendingStiffnessMod"); }
+  public static int Fsget_Prop3D_AxisProperty(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Prop3D_AxisProperty"); }
   public static void Fsset_Prop2D_MatType(global::Pellenex.Data.CProp2D* a0, global::Pellenex.MatType a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_MatType", a1); }
-  public static int* Fsget_Prop3D_MatGradeProp(global::Pellenex.Data.CProp3D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop3D_MatGradeProp"); }
-  public static void Fsset_Prop3D_MatGradeProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatGradeProp", a1); }
+  public static void Fsset_Prop3D_AxisProperty(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_AxisProperty", a1); }
   public static int* Fsget_Prop2D_MatGradeProp(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_MatGradeProp"); }
-  public static int Fsget_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Prop3D_MatAnalProp"); }
+  public static global::Pellenex.MatType Fsget_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Prop3D_MatType"); }
   public static void Fsset_Prop2D_MatGradeProp(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_MatGradeProp", a1); }
-  public static void Fsset_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatAnalProp", a1); }
+  public static void Fsset_Prop3D_MatType(global::Pellenex.Data.CProp3D* a0, global::Pellenex.MatType a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatType", a1); }
   public static int* Fsget_Prop2D_MatAnalProp(global::Pellenex.Data.CProp2D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_MatAnalProp"); }
+  public static int* Fsget_Prop3D_MatGradeProp(global::Pellenex.Data.CProp3D* a0) { return (int*)global::Native.Ptr((void*)a0, "Fsget_Prop3D_MatGradeProp"); }
   public static void Fsset_Prop2D_BendingStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_BendingStiffnessMod", a1); }
   public static void Fsset_Prop2D_MatAnalProp(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_MatAnalProp", a1); }
-  public static global::Pellenex.Prop3dType Fsget_Prop3D_Type(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.Prop3dType>((void*)a0, "Fsget_Prop3D_Type"); }
-  public static global::Pellenex.Data.CProp3dMod* Fsget_Prop3D_PropModPtr(global::Pellenex.Data.CProp3D* a0) { return (global::Pellenex.Data.CProp3dMod*)global::Native.Ptr((void*)a0, "Fsget_Prop3D_PropModPtr"); }
+  public static void Fsset_Prop3D_MatGradeProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatGradeProp", a1); }
+  public static int Fsget_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Prop3D_MatAnalProp"); }
+  public static void Fsset_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatAnalProp", a1); }
   public static double Fsget_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_ShearStiffnessMod"); }
+  public static global::Pellenex.Prop3dType Fsget_Prop3D_Type(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.Prop3dType>((void*)a0, "Fsget_Prop3D_Type"); }
   public static uint Fsget_Prop2D_Colour(global::Pellenex.NamedEntity* a0) { return global::Native.Get<uint>((void*)a0, "Fsget_Prop2D_Colour"); }
-  public static void Fsdestroy_MatRebar(global::Pellenex.Data.Design.CMatRebar* a0) { }
+  public static global::Pellenex.Data.CProp3dMod* Fsget_Prop3D_PropModPtr(global::Pellenex.Data.CProp3D* a0) { return (global::Pellenex.Data.CProp3dMod*)global::Native.Ptr((void*)a0, "Fsget_Prop3D_PropModPtr"); }
   public static void Fsset_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_ShearStiffnessMod", a1); }
+  public static void Fsdestroy_MatRebar(global::Pellenex.Data.Design.CMatRebar* a0) { }
   public static double Fsget_Prop2D_VolumeMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_VolumeMod"); }
   public static global::Pellenex.Data.CSecGeom* Fsget_Section_Offset(global::Pellenex.Data.CSection* a0, int a1) { return (global::Pellenex.Data.CSecGeom*)global::Native.Ptr((void*)a0, "Fsget_Section_Offset", a1); }
   public static double Fsget_SecGeom_Property(global::Pellenex.Data.CSecGeom* a0, double a1, global::Pellenex.Data.section.Property a2) { return global::Native.Get<double>((void*)a0, "Fsget_SecGeom_Property", a1, a2); }
@@ -312,43 +312,45 @@ internal unsafe partial class Module1 {
   public static double dtf(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtf"); }
   public static void dte(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtf", a1); }
   public static double dtd(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtd"); }
-  public static void delete(void* a0, ulong a1) { }
   public static void dtc(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtd", a1); }
   public static double dtb(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtb"); }
+  public static void delete(void* a0, ulong a1) { }
   public static void dta(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtb", a1); }
   internal static uint __scrt_native_dllmain_reason;
-  public static global::Pellenex.Data.CFaceLoadBase.Load2D dyr(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Data.CFaceLoadBase.Load2D>((void*)a0, "dyr"); }
-  public static void dyq(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Data.CFaceLoadBase.Load2D a1) { global::Native.Set((void*)a0, "dyr", a1); }
-  public static int dyp(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dyp"); }
-  public static void dyo(global::Pellenex.Data.CFaceLoadBase* a0, int a1) { global::Native.Set((void*)a0, "dyp", a1); }
   internal static bool dij() { return global::Native.Get<bool>(null, "dij"); }
   internal static bool bei;
   internal static bool dik() { return global::Native.Get<bool>(null, "dik"); }
   internal static bool beo;
   internal static bool beg;
-  public static bool dyn(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<bool>((void*)a0, "dyn"); }
   internal static int bek;
   internal static int beb;
   internal static bool bem;
-  public static void dym(global::Pellenex.Data.CFaceLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "dyn", a1); }
   internal static void din() { }
-  public static global::Pellenex.Direction dyl(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "dyl"); }
   internal static void _app_exit_callback() { }
   internal static void _exit_callback() { }
   internal static bool bel;
   internal static void _cexit() { }
-  public static void dyk(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "dyl", a1); }
   internal static int bej;
   internal static void dje() { }
+  public static int dnn(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dnn"); }
   internal static void* bfc;
+  public static void dnm(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "dnn", a1); }
   internal static void djq(object a0) { }
+  public static global::Pellenex.Data.CFaceLoadBase.Load2D dyr(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Data.CFaceLoadBase.Load2D>((void*)a0, "dyr"); }
+  public static void dyq(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Data.CFaceLoadBase.Load2D a1) { global::Native.Set((void*)a0, "dyr", a1); }
   internal static int bfd;
+  public static int dyp(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dyp"); }
   internal static void djs() { }
+  public static void dyo(global::Pellenex.Data.CFaceLoadBase* a0, int a1) { global::Native.Set((void*)a0, "dyp", a1); }
+  public static bool dyn(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<bool>((void*)a0, "dyn"); }
+  public static void dym(global::Pellenex.Data.CFaceLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "dyn", a1); }
   internal static delegate*<void>* bfa;
   internal static delegate*<void>* EncodePointer(void* a0) { return (delegate*<void>*)global::Native.Ptr((void*)a0, "EncodePointer"); }
   internal static ulong bfb;
+  public static global::Pellenex.Direction dyl(global::Pellenex.Data.CFaceLoadBase* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "dyl"); }
   internal static delegate*<void>* __onexitbegin_app_domain;
   internal static int __exit_list_size_app_domain;
+  public static void dyk(global::Pellenex.Data.CFaceLoadBase* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "dyl", a1); }
   public static double dzh(global::Pellenex.Data.CSpringProp* a0) { return global::Native.Get<double>((void*)a0, "dzh"); }
   public static void dzi(global::Pellenex.Data.CSpringProp* a0, double a1) { global::Native.Set((void*)a0, "dzh", a1); }
   public static void dvh(global::Pellenex.Data.CMember* a0) { }
@@ -436,10 +438,10 @@ internal unsafe partial class Module1 {
   internal static void djb(global::LanguageSupport* a0) { }
   internal static delegate*<void>* bfe;
   internal static delegate*<void>* __onexitend_app_domain;
-  public static void dwk(global::Pellenex.Data.CFaceThermalLoad* a0) { }
   public static bool dtp(global::Pellenex.Data.CRestraint* a0, int a1, bool a2) { return global::Native.Get<bool>((void*)a0, "dtp", a1, a2); }
   public static global::Pellenex.Data.CRestraint* dts(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dts", a1); }
   public static void dtr(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { global::Native.Set((void*)a0, "dts", a2, a1); }
+  public static void dwk(global::Pellenex.Data.CFaceThermalLoad* a0) { }
   public static global::ATL.AtlBlock8* dki(global::Pellenex.NamedEntity* a0) { return (global::ATL.AtlBlock8*)global::Native.Ptr((void*)a0, "dki"); }
   public static sbyte* dkl(global::ATL.AtlBlock8* a0) { return global::Native.Str((void*)a0, "dkl"); }
   public static void dqw(global::Pellenex.NamedEntity* a0, uint a1) { }
@@ -448,7 +450,6 @@ internal unsafe partial class Module1 {
   public static int dut(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "dut"); }
   public static void dus(global::Pellenex.Data.CElement* a0, int a1) { global::Native.Set((void*)a0, "dut", a1); }
   public static global::Pellenex.ElementType dur(global::Pellenex.Data.CElement* a0) { return global::Native.Get<global::Pellenex.ElementType>((void*)a0, "dur"); }
-  public static void dsx(global::Pellenex.Data.CElement* a0) { }
   public static void duq(global::Pellenex.Data.CElement* a0, global::Pellenex.ElementType a1) { global::Native.Set((void*)a0, "dur", a1); }
   public static int dun(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "dun"); }
   public static void dum(global::Pellenex.Data.CElement* a0, int a1) { global::Native.Set((void*)a0, "dun", a1); }
@@ -461,22 +462,21 @@ internal unsafe partial class Module1 {
   public static void duf(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
   public static bool duc(global::Pellenex.Data.CElement* a0) { return global::Native.Get<bool>((void*)a0, "duc"); }
   public static void dub(global::Pellenex.Data.CElement* a0, bool a1) { global::Native.Set((void*)a0, "duc", a1); }
+  public static void dsx(global::Pellenex.Data.CElement* a0) { }
   public static void dvq(global::Pellenex.Data.Design.CMatFabric* a0) { }
-  public static void dtn(global::Pellenex.Data.CRestraint* a0) { }
   public static void dyb(global::Pellenex.Data.CFaceLoad* a0) { }
-  public static double edy(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edy"); }
-  public static double edx(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edx"); }
-  public static int dnn(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dnn"); }
-  public static double* edw(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edw"); }
-  public static void dnm(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "dnn", a1); }
-  public static double* edv(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edv"); }
   public static void dvs(global::Pellenex.Data.CFaceLoad* a0) { }
   public static void dys(global::Pellenex.Data.CFaceThermalLoad* a0) { }
+  public static void dtn(global::Pellenex.Data.CRestraint* a0) { }
   public static double dud(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1) { return global::Native.Get<double>((void*)a0, "dud", a1); }
-  public static void duf(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1, double a2) { global::Native.Set((void*)a0, "dud", a2, a1); }
   public static global::Pellenex.Geometry.CVector2d* dyj(global::Pellenex.Data.CFaceLoadBase* a0) { return (global::Pellenex.Geometry.CVector2d*)global::Native.Ptr((void*)a0, "dyj"); }
+  public static void duf(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1, double a2) { global::Native.Set((void*)a0, "dud", a2, a1); }
+  public static double edy(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edy"); }
   public static double dyv(global::Pellenex.Data.CFaceThermalLoad* a0, int a1) { return global::Native.Get<double>((void*)a0, "dyv", a1); }
+  public static double edx(global::Pellenex.Data.COffset* a0) { return global::Native.Get<double>((void*)a0, "edx"); }
   public static void dyu(global::Pellenex.Data.CFaceThermalLoad* a0, int a1, double a2) { global::Native.Set((void*)a0, "dyv", a2, a1); }
+  public static double* edw(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edw"); }
+  public static double* edv(global::Pellenex.Data.COffset* a0) { return (double*)global::Native.Ptr((void*)a0, "edv"); }
   public static void dxa(global::Pellenex.Data.Design.CMatFrp* a0) { }
   public static void ets(global::Pellenex.GsaAnalysisManager.CStartupController* a0) { }
   public static void ett(global::Pellenex.GwDat.CStartupController* a0) { }
@@ -488,14 +488,14 @@ internal unsafe partial class Module1 {
   public static void dwp(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
   public static void dwo(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
   public static void eee(global::Pellenex.Data.COffset* a0, int a1, bool a2) { }
+  public static void ecp(global::Pellenex.Data.CRestraint* a0) { }
+  public static void dtm(global::Pellenex.Data.CRestraint* a0, int a1) { }
   public static global::Pellenex.Data.CMember.RestraintOption edj(global::Pellenex.Data.CMember* a0) { return global::Native.Get<global::Pellenex.Data.CMember.RestraintOption>((void*)a0, "edj"); }
   public static global::Pellenex.Data.CRestraint* dwb(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dwb", a1); }
   public static void dwa(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { }
   public static global::Pellenex.CMemberInternalRestraint* dwf(global::Pellenex.Data.CMember* a0) { return (global::Pellenex.CMemberInternalRestraint*)global::Native.Ptr((void*)a0, "dwf"); }
   public static void dvs(global::Pellenex.Data.CMember* a0, global::Pellenex.CMemberInternalRestraint* a1) { global::Native.Set((void*)a0, "edj", a1); }
   public static void edi(global::Pellenex.Data.CMember* a0, global::Pellenex.Data.CMember.RestraintOption a1) { global::Native.Set((void*)a0, "edj", a1); }
-  public static void ecp(global::Pellenex.Data.CRestraint* a0) { }
-  public static void dtm(global::Pellenex.Data.CRestraint* a0, int a1) { }
   public static void eco(global::Pellenex.Data.CRestraint* a0) { }
   public static void dyw(global::Pellenex.Data.CFaceThermalLoad* a0, global::Pellenex.Data.CFaceThermalLoad.ThermalType a1) { }
   internal static int bdc;
@@ -511,9 +511,6 @@ internal unsafe partial class Module1 {
   public static global::Pellenex.Data.CRestraint* dtq(int a0, int a1, bool a2) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr(null, "dtq", a0, a1, a2); }
   public static global::Pellenex.Data.CRestraint* dti(int a0, int a1, bool a2) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr(null, "dti", a0, a1, a2); }
   public static int dup(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "dup"); }
-  public static int dnp(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "dnp"); }
-  public static int dmy(int a0) { return global::Native.Get<int>(null, "dmy", a0); }
-  public static global::GsaAPI.EntityType brr(int a0) { return global::Native.Get<global::GsaAPI.EntityType>(null, "brr", a0); }
   public static int djt(global::Pellenex.NamedEntity* a0) { return global::Native.Get<int>((void*)a0, "djt"); }
   public static global::GsaAPI.SupportType GetManagedSupportType(int a0) { return global::Native.Get<global::GsaAPI.SupportType>(null, "ManagedSupportType", a0); }
   public static int GetReferenceEdge(int a0) { return global::Native.Get<int>(null, "ReferenceEdge", a0); }
@@ -539,7 +536,6 @@ internal static unsafe partial class NativeMemory {
 internal static unsafe partial class NativeMethods {
   public static void DestroyUnit(global::Pellenex.Data.CUnit* a0) { }
   public static void DestroyEntList(global::Pellenex.Data.CEntList* a0) { }
-  public static void delete(void* a0, ulong a1) { }
   public static void msclr_interop_FreeNativeString(void* a0) { }
   public static void StandardLibrary_NativeVectorStorage_copy(global::StandardLibrary.NativeVectorStorage* a0, global::StandardLibrary.NativeVectorStorage* a1) { }
   public static void StandardLibrary_NativeVectorStorage_destroy(global::StandardLibrary.NativeVectorStorage* a0) { }
@@ -547,6 +543,7 @@ internal static unsafe partial class NativeMethods {
   public static void StandardLibrary_NativeValueHolder_destroy(global::StandardLibrary.NativeValueHolder* a0) { }
   public static void StandardLibrary_NativeStringHolder_copy(global::StandardLibrary.NativeStringHolder* a0, global::StandardLibrary.NativeStringHolder* a1) { }
   public static void StandardLibrary_NativeStringHolder_destroy(global::StandardLibrary.NativeStringHolder* a0) { }
+  public static void delete(void* a0, ulong a1) { }
   public static void StandardLibrary_NativeBufferHandle_copy(global::StandardLibrary.NativeBufferHandle* a0, global::StandardLibrary.NativeBufferHandle* a1) { }
   public static void DataApi_DataApi_destructor_0(global::Pellenex.DataApi* a0) { }
   public static void Pellenex_Data_Design_CMatTimber_destructor(global::Pellenex.Data.Design.CMatTimber* a0) { }
@@ -568,10 +565,10 @@ internal unsafe partial struct Annotation {
 }
 namespace Pellenex {
 internal unsafe partial struct CList {
-  public static void SetEntityType(int a0, global::Pellenex.SelType a1) { global::Native.Set(null, "EntityType", a1, a0); }
-  public static string GetDefinition(int a0) { return global::Native.Get<string>(null, "Definition", a0); }
-  public static void SetDefinition(int a0, string a1) { global::Native.Set(null, "Definition", a1, a0); }
-  public static global::Pellenex.SelType GetEntityType(int a0) { return global::Native.Get<global::Pellenex.SelType>(null, "EntityType", a0); }
+  public static global::Pellenex.SelType GetEntityType(global::Pellenex.Data.CEntList* a0) { return global::Native.Get<global::Pellenex.SelType>((void*)a0, "EntityType"); }
+  public static void SetEntityType(global::Pellenex.Data.CEntList* a0, global::Pellenex.SelType a1) { global::Native.Set((void*)a0, "EntityType", a1); }
+  public static string GetDefinition(global::Pellenex.Data.CEntList* a0) { return global::Native.Get<string>((void*)a0, "Definition"); }
+  public static void SetDefinition(global::Pellenex.Data.CEntList* a0, string a1) { global::Native.Set((void*)a0, "Definition", a1); }
 }
 }
 namespace Pellenex {
@@ -738,7 +735,6 @@ internal unsafe partial struct CLoadBase {
   public static void Set_iCase(global::Pellenex.Data.CLoadBase* a0, int a1) { }
   public static int GetLoadCase(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "LoadCase"); }
   public static void SetLoadCase(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "LoadCase", a1); }
-  public static int GetList(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "List"); }
 }
 }
 namespace Pellenex.Data {
@@ -885,16 +881,16 @@ internal enum El2DLayer {  }
 }
 namespace Pellenex.Data {
 internal unsafe partial struct ExportWrapper {
-  public static void Delete(void* a0, ulong a1) { }
-  public static int CUnit_get_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1) { return global::Native.Get<int>((void*)a0, "CUnit_get_suffix", a1); }
-  public static void CUnit_set_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1, int a2) { }
-  public static void CEdgeLoad_set_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1, double a2) { }
   public static int CLoadBase_case(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "CLoadBase_case"); }
   public static void CLoadBase_set_case_int(global::Pellenex.Data.CLoadBase* a0, int a1) { }
   public static int CLoadBase_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1) { return global::Native.Get<int>((void*)a0, "CLoadBase_int_prop", a1); }
   public static void CLoadBase_set_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1, int a2) { }
   public static global::Pellenex.Direction CLoadBase_direction(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "CLoadBase_direction"); }
   public static void CLoadBase_set_direction(global::Pellenex.Data.CLoadBase* a0, global::Pellenex.Direction a1) { }
+  public static void Delete(void* a0, ulong a1) { }
+  public static int CUnit_get_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1) { return global::Native.Get<int>((void*)a0, "CUnit_get_suffix", a1); }
+  public static void CUnit_set_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1, int a2) { }
+  public static void CEdgeLoad_set_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1, double a2) { }
   public static int CEdgeLoad_edge(global::Pellenex.Data.CEdgeLoad* a0) { return global::Native.Get<int>((void*)a0, "CEdgeLoad_edge"); }
   public static void CEdgeLoad_set_edge(global::Pellenex.Data.CEdgeLoad* a0, int a1) { }
   public static double CEdgeLoad_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1) { return global::Native.Get<double>((void*)a0, "CEdgeLoad_uni_val", a1); }
@@ -909,9 +905,9 @@ internal unsafe partial struct ExportWrapper {
   public static int CNumFormat_get_sci_sig_fig(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<int>((void*)a0, "CNumFormat_get_sci_sig_fig"); }
   public static double CNumFormat_get_limiting_val(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<double>((void*)a0, "CNumFormat_get_limiting_val"); }
   public static void COpView_update_op_data(global::Pellenex.Data.COpView* a0, int a1) { }
+  public static void LoadPanel_destruct(global::Pellenex.Data.LoadPanel* a0) { }
   public static void COpView_set_summary_off(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static void COpView_set_table_and_summary(global::Pellenex.Data.COpView* a0, bool a1) { }
-  public static void LoadPanel_destruct(global::Pellenex.Data.LoadPanel* a0) { }
   public static bool COpView_by_case(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_case"); }
   public static void COpView_set_by_case(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool COpView_by_group(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_group"); }
@@ -933,8 +929,8 @@ internal unsafe partial struct ExportWrapper {
   public static bool COpView_is_auto_force(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_auto_force"); }
   public static double LoadPanel_orient_angle(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<double>((void*)a0, "LoadPanel_orient_angle"); }
   public static void COpView_set_auto_force(global::Pellenex.Data.COpView* a0, bool a1) { }
-  public static void LoadPanel_set_orient_angle(global::Pellenex.Data.LoadPanel* a0, double a1) { }
   public static bool COpView_detailed_truss_results(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_detailed_truss_results"); }
+  public static void LoadPanel_set_orient_angle(global::Pellenex.Data.LoadPanel* a0, double a1) { }
   public static void COpView_set_detailed_truss_results(global::Pellenex.Data.COpView* a0, bool a1) { }
   public static bool LoadPanel_dummy(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<bool>((void*)a0, "LoadPanel_dummy"); }
   public static bool COpView_centre_values(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_centre_values"); }
@@ -964,9 +960,9 @@ internal unsafe partial struct ExportWrapper {
   public static void COpView_set_disp_points(global::Pellenex.Data.COpView* a0, int a1) { }
   public static int COpView_force_points(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_force_points"); }
   public static void COpView_set_force_points(global::Pellenex.Data.COpView* a0, int a1) { }
+  public static void CEdgeLoad_destruct(global::Pellenex.Data.CEdgeLoad* a0) { }
   public static void COpView_set_num_format(global::Pellenex.Data.COpView* a0, global::Pellenex.Util.CNumFormat* a1) { }
   public static int COpView_size(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_size"); }
-  public static void CEdgeLoad_destruct(global::Pellenex.Data.CEdgeLoad* a0) { }
   public static global::Pellenex.Data.COpView.SOpData* COpView_op_data(global::Pellenex.Data.COpView* a0, int a1) { return (global::Pellenex.Data.COpView.SOpData*)global::Native.Ptr((void*)a0, "COpView_op_data", a1); }
   public static int CLoadBase_upcast_NamedEntity(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "CLoadBase_upcast_NamedEntity"); }
   public static sbyte* NamedEntity_name(int a0) { return global::Native.Str(null, "NamedEntity_name", a0); }

@@ -13,15 +13,21 @@ internal class ModuleLoadExceptionHandlerException : ModuleLoadException
   public ModuleLoadExceptionHandlerException(string message, System.Exception innerException, System.Exception nestedException) : base(message, innerException) { }
 }
 
-internal partial class Module1
-{
-  private static readonly object s_lock = new object();
-  internal static object djr() { return s_lock; }
-}
-
 internal unsafe partial struct sn
 {
   internal struct _Clear_guard { }
+}
+
+internal unsafe partial class Module1
+{
+  private static readonly object s_lock = new object();
+  internal static object djr() { return s_lock; }
+
+  // The face loads reach a load's entity list through these: the load's list, the list's entity
+  // kind, and that kind as the API names it.
+  internal static Pellenex.Data.CEntList* dnp(Pellenex.Data.CLoadBase* load) { return Pellenex.Data.CLoadBase.GetList(load); }
+  internal static Pellenex.SelType dmy(Pellenex.Data.CEntList* list) { return Pellenex.CList.GetEntityType(list); }
+  internal static GsaAPI.EntityType brr(Pellenex.SelType type) { return bst(type); }
 }
 
 internal static unsafe partial class NativeModule
@@ -43,6 +49,12 @@ namespace Pellenex.Data
 
   // Zero is a property with no type set; the API's Property2D_Type uses the same numbers.
   internal enum PropertyType2d { LOAD = 1 }
+
+  internal unsafe partial struct CLoadBase
+  {
+    // Each load holds its own entity list.
+    public static CEntList* GetList(CLoadBase* load) { return (CEntList*)global::Native.Ptr(load, "List"); }
+  }
 
   internal unsafe partial struct CEntList
   {
