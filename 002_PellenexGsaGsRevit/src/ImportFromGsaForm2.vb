@@ -16,17 +16,17 @@ Partial Public Class ImportFromGsaForm
     ''' Keys are GSA section or 2D property numbers. The Loaded maps hold entries already
     ''' present in the model during an update.
     ''' </summary>
-    Private m_descMap As New SortedList(Of Integer, SymbolSection)()
+    Friend m_descMap As New SortedList(Of Integer, SymbolSection)()
     Private m_descMapLoaded As New SortedList(Of Integer, SymbolSection)()
-    Private m_descMap2D As New SortedList(Of Integer, SymbolSection)()
+    Friend m_descMap2D As New SortedList(Of Integer, SymbolSection)()
     Private m_descMap2DLoaded As New SortedList(Of Integer, SymbolSection)()
-    Private m_GsaCommonPt1 As New XYZ(0.0, 0.0, 0.0)
-    Private m_GsaCommonPt2 As New XYZ(0.0, 0.0, 0.0)
-    Private m_RevitCommonPt1 As New XYZ(0.0, 0.0, 0.0)
-    Private m_RevitCommonPt2 As New XYZ(0.0, 0.0, 0.0)
-    Private m_RevitShiftCoord As New XYZ(0.0, 0.0, 0.0)
-    Private m_GivenrotationAngle As Double = 0.0
-    Private m_Tolerance As Double = 0.0328084
+    Friend m_GsaCommonPt1 As New XYZ(0.0, 0.0, 0.0)
+    Friend m_GsaCommonPt2 As New XYZ(0.0, 0.0, 0.0)
+    Friend m_RevitCommonPt1 As New XYZ(0.0, 0.0, 0.0)
+    Friend m_RevitCommonPt2 As New XYZ(0.0, 0.0, 0.0)
+    Friend m_RevitShiftCoord As New XYZ(0.0, 0.0, 0.0)
+    Friend m_GivenrotationAngle As Double = 0.0
+    Friend m_Tolerance As Double = 0.0328084
 
 
     '''<summary>

@@ -33,6 +33,9 @@ Partial Public Class RevitUtil
       WindowsIdentity = Security.Principal.WindowsIdentity.GetCurrent()
     Catch ex As System.UnauthorizedAccessException
       Return False
+    Catch ex As PlatformNotSupportedException
+      ' Mono has no Windows access rules: the folder's read-only flag decides.
+      Return (dInfo.Attributes And System.IO.FileAttributes.ReadOnly) = 0
     End Try
     Dim isWriteAccessAllowed As Boolean = False
     Dim CurrentUser As String = WindowsIdentity.User.Value

@@ -1,0 +1,74 @@
+Imports System.Data.SQLite
+
+''' <summary>The section mappings between GSA descriptions and Revit family types, by use.</summary>
+Public Class mappingsDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property GsRvt_Columns As DataTable
+    Public ReadOnly Property GsRvt_Framing As DataTable
+
+    Public Sub New()
+        DataSetName = "mappingsDataSet"
+        GsRvt_Columns = NewMappingTable("GsRvt_Columns")
+        GsRvt_Framing = NewMappingTable("GsRvt_Framing")
+        Tables.Add(GsRvt_Columns)
+        Tables.Add(GsRvt_Framing)
+    End Sub
+
+    Private Shared Function NewMappingTable(ByVal name As String) As DataTable
+        Dim table As New DataTable(name)
+        table.Columns.Add("GSA_Section_Description", GetType(String))
+        table.Columns.Add("Revit_Family_Type", GetType(String))
+        table.Columns.Add("Revit_Family", GetType(String))
+        Return table
+    End Function
+End Class
+
+Namespace mappingsDataSetTableAdapters
+
+    ''' <summary>Fills a mapping table from the mapping database and writes its changes back.</summary>
+    Public MustInherit Class MappingTableAdapter
+        Inherits System.ComponentModel.Component
+
+        Private ReadOnly m_table As String
+        Public Property Connection As New SQLiteConnection()
+        Public Property ClearBeforeFill As Boolean = True
+
+        Protected Sub New(ByVal table As String)
+            m_table = table
+        End Sub
+
+        Private Function Adapter() As SQLiteDataAdapter
+            Dim a As New SQLiteDataAdapter("SELECT rowid, GSA_Section_Description, Revit_Family_Type, Revit_Family FROM " & m_table, Connection)
+            Dim builder As New SQLiteCommandBuilder(a)
+            a.InsertCommand = builder.GetInsertCommand()
+            a.UpdateCommand = builder.GetUpdateCommand()
+            a.DeleteCommand = builder.GetDeleteCommand()
+            Return a
+        End Function
+
+        Public Function Fill(ByVal table As DataTable) As Integer
+            If ClearBeforeFill Then table.Clear()
+            Return Adapter().Fill(table)
+        End Function
+
+        Public Function Update(ByVal table As DataTable) As Integer
+            Return Adapter().Update(table)
+        End Function
+    End Class
+
+    Public Class GsRvt_ColumnsTableAdapter
+        Inherits MappingTableAdapter
+        Public Sub New()
+            MyBase.New("GsRvt_Columns")
+        End Sub
+    End Class
+
+    Public Class GsRvt_FramingTableAdapter
+        Inherits MappingTableAdapter
+        Public Sub New()
+            MyBase.New("GsRvt_Framing")
+        End Sub
+    End Class
+
+End Namespace
