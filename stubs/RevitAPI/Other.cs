@@ -151,7 +151,11 @@ namespace Autodesk.Revit.Creation
                 fi.AddParameter(BuiltInParameter.FAMILY_TOP_LEVEL_PARAM, StorageType.ElementId, fi.LevelId);
                 fi.AddParameter(BuiltInParameter.FAMILY_TOP_LEVEL_OFFSET_PARAM, StorageType.Double, 0.0);
             }
-            else fi.AddParameter(BuiltInParameter.INSTANCE_REFERENCE_LEVEL_PARAM, StorageType.ElementId, fi.LevelId);
+            else
+            {
+                fi.AddParameter(BuiltInParameter.INSTANCE_REFERENCE_LEVEL_PARAM, StorageType.ElementId, fi.LevelId);
+                fi.AddParameter(BuiltInParameter.Z_JUSTIFICATION, StorageType.Integer, (int)DB.Structure.ZJustification.Top);
+            }
             return fi;
         }
         public FamilyInstance NewFamilyInstance(Curve curve, FamilySymbol symbol, Level level, DB.Structure.StructuralType type) =>

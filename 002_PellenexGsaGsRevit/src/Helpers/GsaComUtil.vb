@@ -710,14 +710,14 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
         End Function
 
         ''' <summary>
-        ''' How the 1D sections (or 2D properties) are used by the entities of entKeyword: empty when no
+        ''' How the 1D sections (or 2D properties) are used by the entities of entityKeyword: empty when no
         ''' entity uses it; for 2D the member kind; for 1D a column when every user is vertical and
         ''' beam when each is horizontal, with vertical and inclined ones taken as the Revit kinds
         ''' chosen (or by member type when byMemberType); UNDEF when the users differ.
         ''' </summary>
-        Public Function SectionUsageType(ByVal b2D As Boolean, ByVal entKeyword As String, ByVal prop As Integer, ByVal vertical As String, ByVal inclined As String, ByVal byMemberType As Boolean) As SectionUsage
+        Public Function SectionUsageType(ByVal b2D As Boolean, ByVal entityKeyword As String, ByVal prop As Integer, ByVal vertical As String, ByVal inclined As String, ByVal byMemberType As Boolean) As SectionUsage
             Dim result As SectionUsage = SectionUsage.SECTION_EMPTY
-            Dim keyword As String = EntKeyword(entKeyword)
+            Dim keyword As String = EntKeyword(entityKeyword)
             For num As Integer = 1 To Highest(keyword)
                 Dim r As String() = Rec(keyword, num)
                 If r Is Nothing OrElse IntAt(r, 5) <> prop Then Continue For
