@@ -237,13 +237,21 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
             Dim db As String = Path.Combine(dir, "mappings.db3")
             Dim script As String = Path.Combine(dir, "mappings.sql")
             If Not File.Exists(db) AndAlso File.Exists(script) Then
-                Using conn As New System.Data.SQLite.SQLiteConnection("data source= " & db)
+                ' made aside and moved in whole, so no one opens it half made
+                Dim made As String = db & "." & Guid.NewGuid().ToString("N")
+                Using conn As New System.Data.SQLite.SQLiteConnection("data source= " & made)
                     conn.Open()
                     Using cmd = conn.CreateCommand()
                         cmd.CommandText = File.ReadAllText(script)
                         cmd.ExecuteNonQuery()
                     End Using
                 End Using
+                System.Data.SQLite.SQLiteConnection.ClearAllPools()
+                Try
+                    File.Move(made, db)
+                Catch ex As IOException
+                    File.Delete(made)
+                End Try
             End If
             Return db
         End Function

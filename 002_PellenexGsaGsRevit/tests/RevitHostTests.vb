@@ -1,0 +1,75 @@
+Imports System.Diagnostics
+
+''' <summary>
+''' The add-in's commands run as Revit runs them: the host runner loads a model into the Revit
+''' stand-in, calls ExportToGsa or ImportFromGsa, and presses through the add-in's own forms.
+''' </summary>
+Public Class RevitHostTests
+
+    Private Shared Function Work() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "gsrevit-" & Guid.NewGuid().ToString("N"))
+        Dim example As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "example")
+        For Each file As String In Directory.GetFiles(example, "*", SearchOption.AllDirectories)
+            Dim target As String = Path.Combine(dir, file.Substring(example.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            IO.File.Copy(file, target)
+        Next
+        Return dir
+    End Function
+
+    Private Shared Function Run(ByVal dir As String, ByVal ParamArray args As String()) As Integer
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RevitHost.exe") & """ " & String.Join(" ", args.Select(Function(a) """" & a & """")))
+        info.WorkingDirectory = dir
+        info.UseShellExecute = False
+        Using p As Process = Process.Start(info)
+            Assert.True(p.WaitForExit(120000), "the runner did not end")
+            Return p.ExitCode
+        End Using
+    End Function
+
+    Private Shared Function Records(ByVal file As String, ByVal keyword As String) As List(Of String())
+        Return IO.File.ReadAllLines(file).Select(Function(l) l.Split(ControlChars.Tab)).Where(Function(f) f(0) = keyword).ToList()
+    End Function
+
+    <Fact>
+    Public Sub ExportWritesTheModelsFrameAndSlabToGsa()
+        Dim dir As String = Work()
+        Assert.Equal(0, Run(dir, "export", "model.txt", "--out", "saved.txt", "--press", "ExportToGsaForm.okButton;ModifyMapping.btnOK;ExportToGsaLogForm.closeButton"))
+        Dim gwb As String = Path.Combine(dir, "model.gwb")
+        ' four columns on two levels: eight nodes; four columns, four beams and the slab
+        Assert.Equal(8, Records(gwb, "NODE").Count)
+        Dim members = Records(gwb, "MEMB")
+        Assert.Equal(4, members.Where(Function(m) m(4) = "E_COLUMN").Count)
+        Assert.Equal(4, members.Where(Function(m) m(4) = "BEAM").Count)
+        Assert.Single(members.Where(Function(m) m(4) = "SLAB" AndAlso m(7).Contains("4 6 8 2")))
+        ' sections named from the mapping database, materials from the structural assets
+        Assert.Equal({"CAT UC UC203x203x46", "CAT UB UB305x165x40"}, Records(gwb, "PROP_SEC").Select(Function(s) s(6)).ToArray())
+        Assert.Equal({"MT_STEEL", "MT_CONCRETE"}, Records(gwb, "MAT").Select(Function(m) m(3)).ToArray())
+        ' the second level is at 13.123 ft = 4.0 m
+        Assert.Equal(3.99989, Double.Parse(Records(gwb, "NODE")(1)(6), Globalization.CultureInfo.InvariantCulture), 4)
+    End Sub
+
+    <Fact>
+    Public Sub ImportCreatesTheMembersOfBothSectionsAsColumnsAndBeams()
+        Dim dir As String = Work()
+        IO.File.Copy(Path.Combine(dir, "import.gwa"), Path.Combine(dir, "run.gwb"))
+        Assert.Equal(0, Run(dir, "import", "empty.txt", "--out", "saved.txt", "--press",
+            "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=run.gwb;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
+        Dim saved As String() = IO.File.ReadAllLines(Path.Combine(dir, "saved.txt"))
+        Assert.Equal(4, saved.Count(Function(l) l.StartsWith("column|UC-Universal Columns|UC254x254x73|Ground|First floor")))
+        Assert.Equal(4, saved.Count(Function(l) l.StartsWith("beam|UB-Universal Beams|UB406x178x54|First floor")))
+        ' GSA metres come in as Revit feet: the 6 m bay is 19.685 ft
+        Assert.Contains(saved, Function(l) l.StartsWith("beam|") AndAlso l.Contains("|19.685039,0,13.12336|"))
+        ' the import writes its sync data (the model sid) back to the GSA file
+        Assert.Single(Records(Path.Combine(dir, "run.gwb"), "SID_MODEL"))
+    End Sub
+
+    <Fact>
+    Public Sub ExportOfAModelWithNoStructureEndsInTheLogNotAThrow()
+        Dim dir As String = Work()
+        Assert.Equal(0, Run(dir, "export", "empty.txt", "--out", "saved.txt", "--press", "ExportToGsaForm.okButton;ExportToGsaLogForm.closeButton"))
+        Assert.Empty(Records(Path.Combine(dir, "empty.gwb"), "MEMB"))
+        Assert.Contains("Number of new Elements = 0", IO.File.ReadAllText(Path.Combine(dir, "empty.rtf")))
+    End Sub
+
+End Class
