@@ -45,6 +45,9 @@ Public Class RevitHostTests
         ' sections named from the mapping database, materials from the structural assets
         Assert.Equal({"CAT UC UC203x203x46", "CAT UB UB305x165x40"}, Records(gwb, "PROP_SEC").Select(Function(s) s(6)).ToArray())
         Assert.Equal({"MT_STEEL", "MT_CONCRETE"}, Records(gwb, "MAT").Select(Function(m) m(3)).ToArray())
+        ' the slab's area load, on a polyline of its outline
+        Assert.Equal("-100", Records(gwb, "LOAD_GRID_AREA").Single()(7))
+        Assert.Contains("(5.999988,4.9999392)", Records(gwb, "POLYLINE").Single()(3))
         ' the second level is at 13.123 ft = 4.0 m
         Assert.Equal(3.99989, Double.Parse(Records(gwb, "NODE")(1)(6), Globalization.CultureInfo.InvariantCulture), 4)
     End Sub

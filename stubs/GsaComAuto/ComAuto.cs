@@ -86,7 +86,7 @@ namespace GsaStandIn
         /// </summary>
         public object GwaCommand(string sCommand)
         {
-            string[] fields = sCommand.Split(',');
+            string[] fields = Fields(sCommand);
             string command = fields[0].Trim().ToUpperInvariant();
             int num = 0;
             if (fields.Length > 2) int.TryParse(fields[2], out num);
@@ -111,6 +111,21 @@ namespace GsaStandIn
                     Set(fields);
                     return 1;
             }
+        }
+
+        /// <summary>The comma-separated fields of a command; a field in double quotes keeps its commas.</summary>
+        static string[] Fields(string line)
+        {
+            var fields = new List<string>();
+            int start = 0;
+            bool quoted = false;
+            for (int i = 0; i < line.Length; i++)
+            {
+                if (line[i] == '"') quoted = !quoted;
+                else if (line[i] == ',' && !quoted) { fields.Add(line.Substring(start, i - start)); start = i + 1; }
+            }
+            fields.Add(line.Substring(start));
+            return fields.ToArray();
         }
 
         /// <summary>The field at a zero-based index of a comma-separated line, or "" past its end.</summary>
