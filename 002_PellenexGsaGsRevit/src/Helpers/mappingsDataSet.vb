@@ -26,7 +26,10 @@ End Class
 
 Namespace mappingsDataSetTableAdapters
 
-    ''' <summary>Fills a mapping table from the mapping database and writes its changes back.</summary>
+    ''' <summary>
+    ''' Fills a mapping table from the mapping database and writes its changes back; the table's
+    ''' columns come first and SQLite's rowid, the key of its updates, after them.
+    ''' </summary>
     Public MustInherit Class MappingTableAdapter
         Inherits System.ComponentModel.Component
 
@@ -39,7 +42,7 @@ Namespace mappingsDataSetTableAdapters
         End Sub
 
         Private Function Adapter() As SQLiteDataAdapter
-            Dim a As New SQLiteDataAdapter("SELECT rowid, GSA_Section_Description, Revit_Family_Type, Revit_Family FROM " & m_table, Connection)
+            Dim a As New SQLiteDataAdapter("SELECT GSA_Section_Description, Revit_Family_Type, Revit_Family, rowid FROM " & m_table, Connection)
             Dim builder As New SQLiteCommandBuilder(a)
             a.InsertCommand = builder.GetInsertCommand()
             a.UpdateCommand = builder.GetUpdateCommand()
