@@ -635,7 +635,9 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
         ''' </summary>
         Public Function SetSection(ByVal num As Integer, ByVal name As String, ByVal sid As String, ByVal usage As SectionUsage, ByVal matNum As Integer, ByVal desc As String, ByVal mat As MembMat, ByVal justification As String, ByVal b1 As Boolean, ByVal b2 As Boolean) As Integer
             num = NumberFor("PROP_SEC", num)
-            SetRec("PROP_SEC", num, name, "NO_RGB", mat.ToString(), matNum, desc, usage.ToString(), If(justification, ""))
+            ' a material below 0 keeps the one the section has
+            Dim matText As String = If(mat < 0, FieldAt(Rec("PROP_SEC", num), 4), mat.ToString())
+            SetRec("PROP_SEC", num, name, "NO_RGB", If(matText = "", MembMat.mmUNDEF.ToString(), matText), matNum, desc, usage.ToString(), If(justification, ""))
             SetSid("PROP_SEC", num, sid)
             Return num
         End Function
