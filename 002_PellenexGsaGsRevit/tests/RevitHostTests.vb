@@ -5,9 +5,16 @@ Imports System.Diagnostics
 ''' stand-in, calls ExportToGsa or ImportFromGsa, and presses through the add-in's own forms.
 ''' </summary>
 Public Class RevitHostTests
+    Implements IDisposable
 
-    Private Shared Function Work() As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "gsrevit-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "gsrevit-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+    End Sub
+
+    ''' <summary>A folder of its own holding a copy of the example models.</summary>
+    Private Function Work() As String
         Dim example As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "example")
         For Each file As String In Directory.GetFiles(example, "*", SearchOption.AllDirectories)
             Dim target As String = Path.Combine(dir, file.Substring(example.Length + 1))
