@@ -82,4 +82,14 @@ Public Class RevitHostTests
         Assert.Contains("Number of new Elements = 0", IO.File.ReadAllText(Path.Combine(dir, "empty.rtf")))
     End Sub
 
+    <Fact>
+    Public Sub UpdateFromTheExportedFileFindsEveryElementByItsSid()
+        Dim dir As String = Work()
+        Assert.Equal(0, Run(dir, "export", "model.txt", "--out", "exported.txt", "--press", "ExportToGsaForm.okButton;ModifyMapping.btnOK;ExportToGsaLogForm.closeButton"))
+        Assert.Equal(0, Run(dir, "update", "model.txt", "--out", "updated.txt", "--press",
+            "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=model.gwb;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
+        ' nothing changed in GSA, so nothing is created twice
+        Assert.Equal(IO.File.ReadAllLines(Path.Combine(dir, "exported.txt")), IO.File.ReadAllLines(Path.Combine(dir, "updated.txt")))
+    End Sub
+
 End Class
