@@ -44,7 +44,6 @@ namespace Autodesk.Revit.DB.Structure
     public class LoadBase : Element
     {
         public XYZ ForceVector { get; set; } = XYZ.Zero;
-        public XYZ MomentVector { get; set; } = XYZ.Zero;
         public XYZ ForceVector1 { get => ForceVector; set => ForceVector = value; }
         public XYZ ForceVector2 { get; set; } = XYZ.Zero;
         public XYZ ForceVector3 { get; set; } = XYZ.Zero;
@@ -90,9 +89,8 @@ namespace Autodesk.Revit.DB.ExtensibleStorage
     {
         internal static readonly Dictionary<Guid, Schema> Registered = new Dictionary<Guid, Schema>();
         internal readonly List<Field> Fields = new List<Field>();
-        internal Schema(Guid g, string name) { GUID = g; SchemaName = name; }
+        internal Schema(Guid g) { GUID = g; }
         public Guid GUID { get; }
-        public string SchemaName { get; }
         public static Schema Lookup(Guid g) => Registered.TryGetValue(g, out var s) ? s : null;
         public Field GetField(string name) => Fields.FirstOrDefault(f => f.FieldName == name);
         public static void EraseSchemaAndAllEntities(Schema s, bool overrideWriteAccess) { Registered.Remove(s.GUID); }
@@ -100,13 +98,12 @@ namespace Autodesk.Revit.DB.ExtensibleStorage
 
     public class SchemaBuilder
     {
-        readonly Guid guid; string name;
+        readonly Guid guid;
         readonly List<Field> fields = new List<Field>();
         public SchemaBuilder(Guid g) { guid = g; }
-        public SchemaBuilder SetSchemaName(string n) { name = n; return this; }
+        public SchemaBuilder SetSchemaName(string n) => this;
         public Field AddArrayField(string n, Type t) { var f = new Field(n, ContainerType.Array); fields.Add(f); return f; }
-        public Field AddSimpleField(string n, Type t) { var f = new Field(n, ContainerType.Simple); fields.Add(f); return f; }
-        public Schema Finish() { var s = new Schema(guid, name); s.Fields.AddRange(fields); Schema.Registered[guid] = s; return s; }
+        public Schema Finish() { var s = new Schema(guid); s.Fields.AddRange(fields); Schema.Registered[guid] = s; return s; }
     }
 
     /// <summary>Values of one schema's fields, as stored on an element.</summary>
@@ -200,7 +197,6 @@ namespace Autodesk.Revit.ApplicationServices
             if (!sharedFiles.TryGetValue(SharedParametersFilename, out var f)) sharedFiles[SharedParametersFilename] = f = new DefinitionFile();
             return f;
         }
-        public string VersionNumber => "2019";
     }
 }
 
@@ -239,7 +235,6 @@ namespace Autodesk.Revit.UI.Selection
     {
         public List<ElementId> Ids { get; } = new List<ElementId>();
         public ICollection<ElementId> GetElementIds() => Ids;
-        public void SetElementIds(ICollection<ElementId> ids) { Ids.Clear(); Ids.AddRange(ids); }
     }
 }
 

@@ -142,7 +142,7 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
         End Function
 
         ''' <summary>Fields of a comma-separated GWA line; a field in double quotes keeps its commas.</summary>
-        Public Shared Function SplitGwa(ByVal line As String) As String()
+        Private Shared Function SplitGwa(ByVal line As String) As String()
             Dim fields As New List(Of String)
             Dim cur As New System.Text.StringBuilder
             Dim quoted As Boolean = False

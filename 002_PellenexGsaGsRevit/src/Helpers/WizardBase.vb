@@ -64,12 +64,6 @@ Namespace Global.WizardBase
             AddHandler HelpButton.Click, Sub(s, e) RaiseEvent HelpButtonClick(Me, EventArgs.Empty)
         End Sub
 
-        Public ReadOnly Property CurrentStepIndex As Integer
-            Get
-                Return m_index
-            End Get
-        End Property
-
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             MyBase.OnLoad(e)
             If m_index < 0 AndAlso WizardSteps.Count > 0 Then ShowStep(0)
