@@ -8,4 +8,4 @@ xunit="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools
 xvfb-run -a mono "$xunit" \
   001_GsaAPI/tests/bin/Debug/GsaAPI.Tests.dll \
   002_PellenexGsaGsRevit/tests/bin/Debug/PellenexGsaGsRevit.Tests.dll \
-  003_gsastaticalink/tests/bin/Debug/GSAStaticaLink.Tests.dll -noshadow
+  003_gsastaticalink/tests/bin/Debug/GSAStaticaLink.Tests.dll -noshadow -parallel none

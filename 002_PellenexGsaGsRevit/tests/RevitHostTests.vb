@@ -88,7 +88,8 @@ Public Class RevitHostTests
         Assert.Equal(0, Run(dir, "export", "model.txt", "--out", "exported.txt", "--press", "ExportToGsaForm.okButton;ModifyMapping.btnOK;ExportToGsaLogForm.closeButton"))
         Assert.Equal(0, Run(dir, "update", "model.txt", "--out", "updated.txt", "--press",
             "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=model.gwb;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
-        ' nothing changed in GSA, so nothing is created twice
+        ' the export's model sid is read back, and nothing changed in GSA, so nothing is created twice
+        Assert.DoesNotContain("not exported from a GsRevit session", IO.File.ReadAllText(Path.Combine(dir, "model.rtf")))
         Assert.Equal(IO.File.ReadAllLines(Path.Combine(dir, "exported.txt")), IO.File.ReadAllLines(Path.Combine(dir, "updated.txt")))
     End Sub
 

@@ -12,6 +12,8 @@ using System.IO;
 using System.Linq;
 using System.Runtime.InteropServices;
 
+[assembly: ComVisible(true)]
+
 namespace GsaStandIn
 {
     [ComVisible(true), Guid("77644F17-E6EB-49E3-AA35-39CC6A3484C9"), ProgId("Gsa.ComAuto")]

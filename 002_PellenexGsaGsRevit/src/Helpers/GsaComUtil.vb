@@ -6,8 +6,8 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
 
     Public Module ComObjects
         ''' <summary>
-        ''' Makes the object registered under a ProgId: a loaded class (or one in a library beside
-        ''' this one) whose ProgId attribute or full name is progId; otherwise the COM class.
+        ''' Makes the object registered under a ProgId: a class whose ProgId attribute or full name
+        ''' is progId, in a COM-visible library loaded or beside this one; otherwise the COM class.
         ''' </summary>
         Public Function CreateObject(ByVal progId As String) As Object
             Dim dir As String = Path.GetDirectoryName(GetType(ComObjects).Assembly.Location)
@@ -18,13 +18,10 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
                 End Try
             Next
             For Each asm As Assembly In AppDomain.CurrentDomain.GetAssemblies()
-                Dim types As Type()
-                Try
-                    types = asm.GetTypes()
-                Catch ex As ReflectionTypeLoadException
-                    types = ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
-                End Try
-                For Each t As Type In types
+                ' only libraries that expose COM classes are searched, as the COM registry holds only those
+                Dim visible = CType(Attribute.GetCustomAttribute(asm, GetType(Runtime.InteropServices.ComVisibleAttribute)), Runtime.InteropServices.ComVisibleAttribute)
+                If visible Is Nothing OrElse Not visible.Value Then Continue For
+                For Each t As Type In asm.GetTypes()
                     Dim attr = CType(Attribute.GetCustomAttribute(t, GetType(Runtime.InteropServices.ProgIdAttribute)), Runtime.InteropServices.ProgIdAttribute)
                     If t.IsClass AndAlso (t.FullName = progId OrElse (attr IsNot Nothing AndAlso attr.Value = progId)) Then
                         Return Activator.CreateInstance(t)
@@ -572,17 +569,16 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
             Return SidOf("GRID_PLANE", num)
         End Function
 
-        ''' <summary>The model's sid: key=value pairs split by "|".</summary>
         Public Sub SetModelSid(ByVal sid As String)
             SetRec("SID_MODEL", 0, sid)
         End Sub
 
+        ''' <summary>The model's sid, "{RVT:{key:value}{key:value}...}", as key and value pairs.</summary>
         Public Function ParseModelSid(ByRef pairs As SortedList(Of String, String)) As Boolean
             Dim text As String = SidOf("MODEL", 0)
-            If String.IsNullOrEmpty(text) Then Return False
-            For Each pair As String In text.Split("|"c)
-                Dim kv As String() = pair.Split(New Char() {"="c}, 2)
-                If kv.Length = 2 Then pairs(kv(0)) = kv(1)
+            If Not text.StartsWith("{RVT:") Then Return False
+            For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(text, "\{([A-Za-z_]+):([^{}]*)\}")
+                pairs(m.Groups(1).Value) = m.Groups(2).Value
             Next
             Return True
         End Function
