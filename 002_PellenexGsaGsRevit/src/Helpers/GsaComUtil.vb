@@ -570,7 +570,7 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
         End Function
 
         Public Sub SetModelSid(ByVal sid As String)
-            SetRec("SID_MODEL", 0, sid)
+            SetSid("MODEL", 0, sid)
         End Sub
 
         ''' <summary>The model's sid, "{RVT:{key:value}{key:value}...}", as key and value pairs.</summary>
