@@ -1,5 +1,5 @@
-// Creates a node, an element, a 2D property and a beam load through the GsaAPI object model, sets their values,
-// and prints what reads back. The load's entity type goes to the engine's selection type and back.
+// Creates a node, an element, a 2D property, a beam load, an edge load and a spring property through the GsaAPI
+// object model, sets their values, and prints what reads back. The load's entity type goes to the engine's selection type and back.
 using System;
 using GsaAPI;
 
@@ -33,5 +33,16 @@ internal static class Program
     Console.WriteLine($"Beam load: case {load.Case}, type {load.Type}, entities {load.EntityType} \"{load.EntityList}\"");
     load.EntityType = EntityType.Member;
     Console.WriteLine($"Beam load entity type set to Member reads back {load.EntityType}");
+
+    var edge = new EdgeLoad(1.5, 2.5);
+    edge.Case = 2;
+    edge.Edge = 3;
+    edge.Direction = Direction.Z;
+    Console.WriteLine($"Edge load: case {edge.Case}, edge {edge.Edge}, direction {edge.Direction}, values {edge.ValueAtEnd1} to {edge.ValueAtEnd2}");
+
+    var spring = new AxialSpringProperty();
+    spring.Stiffness = 1200.0;
+    spring.DampingRatio = 0.05;
+    Console.WriteLine($"Axial spring: stiffness {spring.Stiffness}, damping ratio {spring.DampingRatio}");
   }
 }

@@ -38,6 +38,41 @@ public class ObjectModelTests
     Assert.Equal(4, element.Property);
     Assert.Equal(7, element.Group);
     Assert.Equal(30.0, element.OrientationAngle);
+    var member = new Member { Type1D = ElementType.BAR };
+    Assert.Equal(ElementType.BAR, member.Type1D);
+    var panel = new LoadPanelElement { Property = 2, Group = 3, OrientationAngle = 15.0, IsDummy = true };
+    Assert.Equal((2, 3, 15.0, true), (panel.Property, panel.Group, panel.OrientationAngle, panel.IsDummy));
+  }
+
+  [Fact]
+  public void LoadSpringAndOutputSettingsReadBack()
+  {
+    var edge = new EdgeLoad(1.5, 2.5) { Case = 4, AxisProperty = -1, Direction = Direction.Y, Edge = 2 };
+    Assert.Equal((4, -1, Direction.Y, 2, 1.5, 2.5), (edge.Case, edge.AxisProperty, edge.Direction, edge.Edge, edge.ValueAtEnd1, edge.ValueAtEnd2));
+    var nodeLoad = new NodeLoad { Case = 2, AxisProperty = 1 };
+    Assert.Equal((2, 1), (nodeLoad.Case, nodeLoad.AxisProperty));
+    var area = new GridAreaLoad { IsProjected = true, PolyLineReference = 5 };
+    var line = new GridLineLoad { IsProjected = true, PolyLineReference = 6 };
+    Assert.Equal((true, 5, true, 6), (area.IsProjected, area.PolyLineReference, line.IsProjected, line.PolyLineReference));
+    var gravity = new GravityLoad();
+    gravity.Factor.Z = -1.0;
+    Assert.Equal(-1.0, gravity.Factor.Z);
+
+    var axial = new AxialSpringProperty { Stiffness = 1200.0, DampingRatio = 0.05 };
+    var gap = new GapSpringProperty { Stiffness = 10.0, DampingRatio = 0.02 };
+    Assert.Equal((1200.0, 0.05, 10.0, 0.02), (axial.Stiffness, axial.DampingRatio, gap.Stiffness, gap.DampingRatio));
+
+    var spec = new OutputSpecification();
+    Assert.True(spec.OmitSummary);
+    spec.OmitSummary = false;
+    spec.ByCase = true;
+    spec.NumberOfForcePoints = 5;
+    Assert.Equal((false, true, 5), (spec.OmitSummary, spec.ByCase, spec.NumberOfForcePoints));
+    spec.Units.TimeMedium = TimeUnit.Year;
+    Assert.Equal(TimeUnit.Year, spec.Units.TimeMedium);
+    spec.Units.TimeMedium = TimeUnit.Second;
+    Assert.Equal(TimeUnit.Second, spec.Units.TimeMedium);
+    Assert.Throws<ArgumentException>(() => spec.Units.TimeLong = TimeUnit.Millisecond);
   }
 
   [Fact]

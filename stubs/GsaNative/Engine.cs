@@ -150,11 +150,11 @@ internal static unsafe partial class WrapDesignTaskSteel {
   public static double* getUtilTarget(global::Pellenex.CDesignTask* a0) { return (double*)global::Native.Ptr((void*)a0, "UtilTarget"); }
   public static double* getUtilTargetLower(global::Pellenex.CDesignTask* a0) { return (double*)global::Native.Ptr((void*)a0, "UtilTargetLower"); }
   public static global::Pellenex.CDesignTask.Objective opt_primary(global::Pellenex.CDesignTask* a0) { return global::Native.Get<global::Pellenex.CDesignTask.Objective>((void*)a0, "opt_primary"); }
-  public static void opt_setPrimary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { }
+  public static void opt_setPrimary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { global::Native.Set((void*)a0, "opt_primary", a1); }
   public static global::Pellenex.CDesignTask.Objective opt_secondary(global::Pellenex.CDesignTask* a0) { return global::Native.Get<global::Pellenex.CDesignTask.Objective>((void*)a0, "opt_secondary"); }
-  public static void opt_setSecondary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { }
+  public static void opt_setSecondary_(global::Pellenex.CDesignTask* a0, global::Pellenex.CDesignTask.Objective a1) { global::Native.Set((void*)a0, "opt_secondary", a1); }
   public static bool optGroup(global::Pellenex.CDesignTask* a0) { return global::Native.Get<bool>((void*)a0, "optGroup"); }
-  public static void setOptGroup(global::Pellenex.CDesignTask* a0, bool a1) { global::Native.Set((void*)a0, "OptGroup", a1); }
+  public static void setOptGroup(global::Pellenex.CDesignTask* a0, bool a1) { global::Native.Set((void*)a0, "optGroup", a1); }
 }
 }
 internal static unsafe partial class ContainerHelper {
@@ -184,7 +184,7 @@ internal static unsafe partial class Function {
   public static global::ATL.AtlBlock8* Fsget_NamedEntity_Name(global::Pellenex.NamedEntity* a0) { return (global::ATL.AtlBlock8*)global::Native.Ptr((void*)a0, "Fsget_NamedEntity_Name"); }
   public static sbyte* Fsget_String_Buffer(global::ATL.AtlBlock8* a0) { return global::Native.Str((void*)a0, "Fsget_String_Buffer"); }
   public static void Fsdestroy_Prop2D(global::Pellenex.Data.CProp2D* a0) { }
-  public static void Fsset_NamedEntity_Colour(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Fsget_NamedEntity_Colour", a1); }
+  public static void Fsset_NamedEntity_Colour(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Colour", a1); }
   public static double* Fsget_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0) { return (double*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod"); }
   public static global::Pellenex.Data.PropertyType2d Fsget_Prop2D_Type(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.Data.PropertyType2d>((void*)a0, "Fsget_Prop2D_Type"); }
   public static void Fsset_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod", a1); }
@@ -212,7 +212,7 @@ internal static unsafe partial class Function {
   public static void Fsset_Prop3D_MatAnalProp(global::Pellenex.Data.CProp3D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop3D_MatAnalProp", a1); }
   public static double Fsget_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<double>((void*)a0, "Fsget_Prop2D_ShearStiffnessMod"); }
   public static global::Pellenex.Prop3dType Fsget_Prop3D_Type(global::Pellenex.Data.CProp3D* a0) { return global::Native.Get<global::Pellenex.Prop3dType>((void*)a0, "Fsget_Prop3D_Type"); }
-  public static uint Fsget_Prop2D_Colour(global::Pellenex.NamedEntity* a0) { return global::Native.Get<uint>((void*)a0, "Fsget_Prop2D_Colour"); }
+  public static uint Fsget_Prop2D_Colour(global::Pellenex.NamedEntity* a0) { return global::Native.Get<uint>((void*)a0, "Colour"); }
   public static global::Pellenex.Data.CProp3dMod* Fsget_Prop3D_PropModPtr(global::Pellenex.Data.CProp3D* a0) { return (global::Pellenex.Data.CProp3dMod*)global::Native.Ptr((void*)a0, "Fsget_Prop3D_PropModPtr"); }
   public static void Fsset_Prop2D_ShearStiffnessMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_ShearStiffnessMod", a1); }
   public static void Fsdestroy_MatRebar(global::Pellenex.Data.Design.CMatRebar* a0) { }
@@ -220,10 +220,10 @@ internal static unsafe partial class Function {
   public static global::Pellenex.Data.CSecGeom* Fsget_Section_Offset(global::Pellenex.Data.CSection* a0, int a1) { return (global::Pellenex.Data.CSecGeom*)global::Native.Ptr((void*)a0, "Fsget_Section_Offset", a1); }
   public static double Fsget_SecGeom_Property(global::Pellenex.Data.CSecGeom* a0, double a1, global::Pellenex.Data.section.Property a2) { return global::Native.Get<double>((void*)a0, "Fsget_SecGeom_Property", a1, a2); }
   public static global::Pellenex.MatType Fsget_Section_MatType(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<global::Pellenex.MatType>((void*)a0, "Fsget_Section_MatType", a1); }
-  public static void Fsset_Section_MatType(global::Pellenex.Data.CSection* a0, global::Pellenex.MatType a1, int a2) { global::Native.Set((void*)a0, "Fsget_Section_MatType", a2, a1); }
+  public static void Fsset_Section_MatType(global::Pellenex.Data.CSection* a0, global::Pellenex.MatType a1, int a2) { global::Native.Set((void*)a0, "Fsget_Section_MatType", a1, a2); }
   public static void Fsset_Prop2D_VolumeMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_VolumeMod", a1); }
-  public static int Fsget_Section_MatGradeProp(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<int>((void*)a0, "Fsget_Section_MatGradeProp", a1); }
-  public static int Fsget_Section_MatAnalProp(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<int>((void*)a0, "Fsget_Section_MatAnalProp", a1); }
+  public static int Fsget_Section_MatGradeProp(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<int>(Fsget_Section_Offset(a0, a1), "Fsget_Section_MatGradeProp"); }
+  public static int Fsget_Section_MatAnalProp(global::Pellenex.Data.CSection* a0, int a1) { return global::Native.Get<int>(Fsget_Section_Offset(a0, a1), "Fsget_Section_MatAnalProp"); }
   public static int Fsget_Section_Pool(global::Pellenex.Data.CSection* a0) { return global::Native.Get<int>((void*)a0, "Fsget_Section_Pool"); }
   public static void Fsset_Section_Pool(global::Pellenex.Data.CSection* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Section_Pool", a1); }
   public static void Fsset_Section_MatGradeProp(global::Pellenex.Data.CSecGeom* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Section_MatGradeProp", a1); }
@@ -304,8 +304,8 @@ internal unsafe partial class Module1 {
   public static void buw(global::std.NativeOwnedPointer* a0) { }
   internal static int wmemcmp(char* a0, char* a1, ulong a2) { return global::Native.Get<int>(null, "wmemcmp", (long)a0, (long)a1, a2); }
   internal static void dkr(long a0) { }
-  public static bool ebv(global::Pellenex.Data.CMember* a0) { return global::Native.Get<bool>((void*)a0, "ebv"); }
-  public static void ebt(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "ebv", a1); }
+  public static bool ebv(global::Pellenex.Data.CMember* a0) { return global::Native.Get<bool>((void*)a0, "eef"); }
+  public static void ebt(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "eef", a1); }
   public static void delete(global::Pellenex.CDesignTask* a0, ulong a1) { }
   public static void dsy(global::Pellenex.Data.CMember* a0) { }
   public static void delete(global::Pellenex.Data.CMember* a0, ulong a1) { }
@@ -365,10 +365,10 @@ internal unsafe partial class Module1 {
   public static double eei(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "eei"); }
   public static void eeh(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "eei", a1); }
   public static bool eef(global::Pellenex.Data.CMember* a0) { return global::Native.Get<bool>((void*)a0, "eef"); }
-  public static void eed(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "eeg", a1); }
+  public static void eed(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "eef", a1); }
   public static int* eec(global::Pellenex.Data.CMember* a0) { return (int*)global::Native.Ptr((void*)a0, "eec"); }
   public static void eeb(global::Pellenex.Data.CMember* a0, global::Pellenex.ElementType a1) { global::Native.Set((void*)a0, "eec", a1); }
-  public static void eea(global::Pellenex.Data.CMember* a0, global::Pellenex.Member.AnalysisOrder a1) { }
+  public static void eea(global::Pellenex.Data.CMember* a0, global::Pellenex.Member.AnalysisOrder a1) { global::Native.Set((void*)a0, "eea", a1); }
   public static double edz(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "edz"); }
   public static void edy(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "edz", a1); }
   public static global::Pellenex.MeshMode2d edx(global::Pellenex.Data.CMember* a0) { return global::Native.Get<global::Pellenex.MeshMode2d>((void*)a0, "edx"); }
@@ -377,12 +377,12 @@ internal unsafe partial class Module1 {
   public static void edu(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "edv", a1); }
   public static bool edt(global::Pellenex.Data.CMember* a0) { return global::Native.Get<bool>((void*)a0, "edt"); }
   public static void eds(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "edt", a1); }
-  public static double dvo(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dvo"); }
-  public static void dvn(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "edj", a1); }
-  public static double dvm(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dvm"); }
-  public static void dvl(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "edj", a1); }
-  public static double dvk(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dvk"); }
-  public static void dvj(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "edj", a1); }
+  public static double dvo(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtf"); }
+  public static void dvn(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtf", a1); }
+  public static double dvm(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtd"); }
+  public static void dvl(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtd", a1); }
+  public static double dvk(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtb"); }
+  public static void dvj(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtb", a1); }
   internal static void bhd(global::Block48Slot01* a0, ulong a1) { }
   internal static void bhd(global::wk* a0, ulong a1) { }
   internal static void bhd(global::Block48Slot02* a0, ulong a1) { }
@@ -438,13 +438,13 @@ internal unsafe partial class Module1 {
   internal static void djb(global::LanguageSupport* a0) { }
   internal static delegate*<void>* bfe;
   internal static delegate*<void>* __onexitend_app_domain;
-  public static bool dtp(global::Pellenex.Data.CRestraint* a0, int a1, bool a2) { return global::Native.Get<bool>((void*)a0, "dtp", a1, a2); }
+  public static bool dtp(global::Pellenex.Data.CRestraint* a0, int a1, bool a2) { return (global::Native.Get<int>((void*)a0, "Flags") & a1) != 0; }
   public static global::Pellenex.Data.CRestraint* dts(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dts", a1); }
   public static void dtr(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { global::Native.Set((void*)a0, "dts", a2, a1); }
   public static void dwk(global::Pellenex.Data.CFaceThermalLoad* a0) { }
   public static global::ATL.AtlBlock8* dki(global::Pellenex.NamedEntity* a0) { return (global::ATL.AtlBlock8*)global::Native.Ptr((void*)a0, "dki"); }
   public static sbyte* dkl(global::ATL.AtlBlock8* a0) { return global::Native.Str((void*)a0, "dkl"); }
-  public static void dqw(global::Pellenex.NamedEntity* a0, uint a1) { }
+  public static void dqw(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Colour", a1); }
   public static int duv(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "duv"); }
   public static void duu(global::Pellenex.Data.CElement* a0, int a1) { global::Native.Set((void*)a0, "duv", a1); }
   public static int dut(global::Pellenex.Data.CElement* a0) { return global::Native.Get<int>((void*)a0, "dut"); }
@@ -456,10 +456,10 @@ internal unsafe partial class Module1 {
   public static double dul(global::Pellenex.Data.CElement* a0) { return global::Native.Get<double>((void*)a0, "dul"); }
   public static void duk(global::Pellenex.Data.CElement* a0, double a1) { global::Native.Set((void*)a0, "dul", a1); }
   public static global::Pellenex.Data.COffset* duj(global::Pellenex.Data.CElement* a0) { return (global::Pellenex.Data.COffset*)global::Native.Ptr((void*)a0, "duj"); }
-  public static void dui(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
-  public static void duh(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
-  public static void dug(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
-  public static void duf(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "duj", a1); }
+  public static void dui(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edy", a1); }
+  public static void duh(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edx", a1); }
+  public static void dug(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edw", a1); }
+  public static void duf(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edv", a1); }
   public static bool duc(global::Pellenex.Data.CElement* a0) { return global::Native.Get<bool>((void*)a0, "duc"); }
   public static void dub(global::Pellenex.Data.CElement* a0, bool a1) { global::Native.Set((void*)a0, "duc", a1); }
   public static void dsx(global::Pellenex.Data.CElement* a0) { }
@@ -481,27 +481,27 @@ internal unsafe partial class Module1 {
   public static void ets(global::Pellenex.GsaAnalysisManager.CStartupController* a0) { }
   public static void ett(global::Pellenex.GwDat.CStartupController* a0) { }
   public static void efv(global::Pellenex.Data.CNodeLoad* a0) { }
-  public static void dqg(global::Pellenex.NamedEntity* a0, uint a1) { }
+  public static void dqg(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Colour", a1); }
   public static global::Pellenex.Data.COffset* eeg(global::Pellenex.Data.CMember* a0) { return (global::Pellenex.Data.COffset*)global::Native.Ptr((void*)a0, "eeg"); }
-  public static void dwr(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
-  public static void dwq(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
-  public static void dwp(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
-  public static void dwo(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "eeg", a1); }
-  public static void eee(global::Pellenex.Data.COffset* a0, int a1, bool a2) { }
-  public static void ecp(global::Pellenex.Data.CRestraint* a0) { }
-  public static void dtm(global::Pellenex.Data.CRestraint* a0, int a1) { }
+  public static void dwr(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edy", a1); }
+  public static void dwq(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edx", a1); }
+  public static void dwp(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edw", a1); }
+  public static void dwo(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edv", a1); }
+  public static void eee(global::Pellenex.Data.COffset* a0, int a1, bool a2) { global::Native.Set((void*)a0, "eaw", a2, a1); }
+  public static void ecp(global::Pellenex.Data.CRestraint* a0) { global::Native.Set((void*)a0, "Flags", 0); }
+  public static void dtm(global::Pellenex.Data.CRestraint* a0, int a1) { global::Native.Set((void*)a0, "Flags", global::Native.Get<int>((void*)a0, "Flags") | a1); }
   public static global::Pellenex.Data.CMember.RestraintOption edj(global::Pellenex.Data.CMember* a0) { return global::Native.Get<global::Pellenex.Data.CMember.RestraintOption>((void*)a0, "edj"); }
-  public static global::Pellenex.Data.CRestraint* dwb(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dwb", a1); }
-  public static void dwa(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { }
+  public static global::Pellenex.Data.CRestraint* dwb(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dts", a1); }
+  public static void dwa(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { global::Native.Set((void*)a0, "dts", a2, a1); }
   public static global::Pellenex.CMemberInternalRestraint* dwf(global::Pellenex.Data.CMember* a0) { return (global::Pellenex.CMemberInternalRestraint*)global::Native.Ptr((void*)a0, "dwf"); }
-  public static void dvs(global::Pellenex.Data.CMember* a0, global::Pellenex.CMemberInternalRestraint* a1) { global::Native.Set((void*)a0, "edj", a1); }
+  public static void dvs(global::Pellenex.Data.CMember* a0, global::Pellenex.CMemberInternalRestraint* a1) { global::Native.Set((void*)a0, "dwf", a1); }
   public static void edi(global::Pellenex.Data.CMember* a0, global::Pellenex.Data.CMember.RestraintOption a1) { global::Native.Set((void*)a0, "edj", a1); }
   public static void eco(global::Pellenex.Data.CRestraint* a0) { }
-  public static void dyw(global::Pellenex.Data.CFaceThermalLoad* a0, global::Pellenex.Data.CFaceThermalLoad.ThermalType a1) { }
+  public static void dyw(global::Pellenex.Data.CFaceThermalLoad* a0, global::Pellenex.Data.CFaceThermalLoad.ThermalType a1) { global::Native.Set((void*)a0, "dyw", a1); }
   internal static int bdc;
   internal static int bdi;
   public static int eaw(global::Pellenex.Data.COffset* a0, int a1) { return global::Native.Get<int>((void*)a0, "eaw", a1); }
-  public static bool eax(int a0) { return global::Native.Get<bool>(null, "eax", a0); }
+  public static bool eax(int a0) { return a0 != 0; }
   public static double eav(int a0) { return global::Native.Get<double>(null, "eav", a0); }
   public static int dtw(global::Pellenex.Data.CMember* a0) { return global::Native.Get<int>((void*)a0, "dtw"); }
   public static double dtx(int a0) { return global::Native.Get<double>(null, "dtx", a0); }
@@ -632,7 +632,7 @@ internal unsafe partial struct CGravityLoad {
   public int GetCase() { return global::Native.Get<int>(global::Native.Addr(ref this), "Case"); }
   public void SetCase(int a0) { global::Native.Set(global::Native.Addr(ref this), "Case", a0); }
   public void Destroy() { }
-  public global::Pellenex.Geometry.CVector3d* GetFactor() { return (global::Pellenex.Geometry.CVector3d*)global::Native.New(); }
+  public global::Pellenex.Geometry.CVector3d* GetFactor() { return (global::Pellenex.Geometry.CVector3d*)global::Native.Ptr(global::Native.Addr(ref this), "Factor"); }
 }
 }
 namespace Pellenex.Data {
@@ -640,7 +640,7 @@ internal unsafe partial struct CGridAreaLoad {
   public double GetValue() { return global::Native.Get<double>(global::Native.Addr(ref this), "Value"); }
   public void SetValue(double a0) { global::Native.Set(global::Native.Addr(ref this), "Value", a0); }
   public int GetPolyLineReference() { return global::Native.Get<int>(global::Native.Addr(ref this), "PolyLineReference"); }
-  public void SetPolyLineRef(int a0) { global::Native.Set(global::Native.Addr(ref this), "PolyLineRef", a0); }
+  public void SetPolyLineRef(int a0) { global::Native.Set(global::Native.Addr(ref this), "PolyLineReference", a0); }
   public int GetPolyLineType() { return global::Native.Get<int>(global::Native.Addr(ref this), "PolyLineType"); }
   public void SetPolyLineType(global::Pellenex.Data.CGridAreaLoad.Shape a0) { global::Native.Set(global::Native.Addr(ref this), "PolyLineType", a0); }
   public void Destroy() { }
@@ -657,7 +657,7 @@ internal unsafe partial struct CGridLineLoad {
   public double GetValue(int a0) { return global::Native.Get<double>(global::Native.Addr(ref this), "Value", a0); }
   public void SetValue(int a0, double a1) { global::Native.Set(global::Native.Addr(ref this), "Value", a1, a0); }
   public int GetPolyLineReference() { return global::Native.Get<int>(global::Native.Addr(ref this), "PolyLineReference"); }
-  public void SetPolyLineReference(int a0, bool a1) { global::Native.Set(global::Native.Addr(ref this), "PolyLineReference", a1, a0); }
+  public void SetPolyLineReference(int a0, bool a1) { global::Native.Set(global::Native.Addr(ref this), "PolyLineReference", a0); }
   public void SetShape(global::Pellenex.Data.CGridLineLoad.Shape a0) { global::Native.Set(global::Native.Addr(ref this), "Shape", a0); }
   public sbyte* GetName() { return global::Native.Str(global::Native.Addr(ref this), "Name"); }
   public global::Pellenex.Data.CGridLineLoad.Shape GetShape() { return global::Native.Get<global::Pellenex.Data.CGridLineLoad.Shape>(global::Native.Addr(ref this), "Shape"); }
@@ -667,7 +667,7 @@ internal enum Shape { kPolyline, kPolyLineRef }
 namespace Pellenex.Data {
 internal unsafe partial struct CGridLoadBase {
   public bool IsProjected() { return global::Native.Get<bool>(global::Native.Addr(ref this), "Projected"); }
-  public void SetIsProjected(bool a0) { global::Native.Set(global::Native.Addr(ref this), "IsProjected", a0); }
+  public void SetIsProjected(bool a0) { global::Native.Set(global::Native.Addr(ref this), "Projected", a0); }
   public int GetCase() { return global::Native.Get<int>(global::Native.Addr(ref this), "Case"); }
   public void SetCase(int a0) { global::Native.Set(global::Native.Addr(ref this), "Case", a0); }
   public int GetAxisProperty() { return global::Native.Get<int>(global::Native.Addr(ref this), "AxisProperty"); }
@@ -676,7 +676,7 @@ internal unsafe partial struct CGridLoadBase {
   public void SetGridSurface(int a0) { global::Native.Set(global::Native.Addr(ref this), "GridSurface", a0); }
   public int GetLoadDirection() { return global::Native.Get<int>(global::Native.Addr(ref this), "LoadDirection"); }
   public void SetLoadDirection(global::Pellenex.Direction a0) { global::Native.Set(global::Native.Addr(ref this), "LoadDirection", a0); }
-  public static void SetIsProjected(global::Pellenex.Data.CGridLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "IsProjected", a1); }
+  public static void SetIsProjected(global::Pellenex.Data.CGridLoadBase* a0, bool a1) { global::Native.Set((void*)a0, "Projected", a1); }
   public static bool IsProjected(global::Pellenex.Data.CGridLoadBase* a0) { return global::Native.Get<bool>((void*)a0, "Projected"); }
   public static int GetCase(global::Pellenex.Data.CGridLoadBase* a0) { return global::Native.Get<int>((void*)a0, "Case"); }
   public static void SetCase(global::Pellenex.Data.CGridLoadBase* a0, int a1) { global::Native.Set((void*)a0, "Case", a1); }
@@ -731,8 +731,8 @@ internal unsafe partial struct CGridSurface {
 }
 namespace Pellenex.Data {
 internal unsafe partial struct CLoadBase {
-  public static int Get_iCase(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "Get_iCase"); }
-  public static void Set_iCase(global::Pellenex.Data.CLoadBase* a0, int a1) { }
+  public static int Get_iCase(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "iCase"); }
+  public static void Set_iCase(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "iCase", a1); }
   public static int GetLoadCase(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "LoadCase"); }
   public static void SetLoadCase(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "LoadCase", a1); }
 }
@@ -766,7 +766,7 @@ internal unsafe partial struct CNode {
 }
 namespace Pellenex.Data {
 internal unsafe partial struct CNodeLoad {
-  public static int GetEffectiveAxisProperty(global::Pellenex.Data.CNodeLoad* a0) { return global::Native.Get<int>((void*)a0, "EffectiveAxisProperty"); }
+  public static int GetEffectiveAxisProperty(global::Pellenex.Data.CNodeLoad* a0) { return global::Native.Get<int>((void*)a0, "Axis"); }
   public static void SetAxis(global::Pellenex.Data.CNodeLoad* a0, int a1) { global::Native.Set((void*)a0, "Axis", a1); }
   public static global::Pellenex.Direction GetDirection(global::Pellenex.Data.CNodeLoad* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "Direction"); }
   public static void SetDirection(global::Pellenex.Data.CNodeLoad* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "Direction", a1); }
@@ -831,14 +831,14 @@ internal unsafe partial struct CSpringProp {
   public static void Destroy(global::Pellenex.Data.CSpringProp* a0) { }
   public static void create_this(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Data.SpringType a1) { }
   public static double get_DampingRatio(global::Pellenex.Data.CSpringProp* a0) { return global::Native.Get<double>((void*)a0, "get_DampingRatio"); }
-  public static void set_DampingRatio(global::Pellenex.Data.CSpringProp* a0, double a1) { }
+  public static void set_DampingRatio(global::Pellenex.Data.CSpringProp* a0, double a1) { global::Native.Set((void*)a0, "get_DampingRatio", a1); }
   public double GetValue(global::Pellenex.Direction a0) { return global::Native.Get<double>(global::Native.Addr(ref this), "Value", a0); }
-  public double SetValue(global::Pellenex.Direction a0, double a1) { return global::Native.Get<double>(global::Native.Addr(ref this), "Value", a0, a1); }
+  public double SetValue(global::Pellenex.Direction a0, double a1) { global::Native.Set(global::Native.Addr(ref this), "Value", a1, a0); return a1; }
   public int* GetPropPtr(global::Pellenex.Direction a0) { return (int*)global::Native.Ptr(global::Native.Addr(ref this), "PropPtr", a0); }
   public double GetStiffness(global::Pellenex.Direction a0) { return global::Native.Get<double>(global::Native.Addr(ref this), "Stiffness", a0); }
   public void SetStiffness(global::Pellenex.Direction a0, double a1) { global::Native.Set(global::Native.Addr(ref this), "Stiffness", a1, a0); }
-  public static double get_Stiffness(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1) { return global::Native.Get<double>((void*)a0, "get_Stiffness", a1); }
-  public static void set_Stiffness(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1, double a2) { }
+  public static double get_Stiffness(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1) { return global::Native.Get<double>((void*)a0, "Stiffness", a1); }
+  public static void set_Stiffness(global::Pellenex.Data.CSpringProp* a0, global::Pellenex.Direction a1, double a2) { global::Native.Set((void*)a0, "Stiffness", a2, a1); }
 }
 }
 namespace Pellenex.Data {
@@ -882,23 +882,23 @@ internal enum El2DLayer {  }
 namespace Pellenex.Data {
 internal unsafe partial struct ExportWrapper {
   public static int CLoadBase_case(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "CLoadBase_case"); }
-  public static void CLoadBase_set_case_int(global::Pellenex.Data.CLoadBase* a0, int a1) { }
+  public static void CLoadBase_set_case_int(global::Pellenex.Data.CLoadBase* a0, int a1) { global::Native.Set((void*)a0, "CLoadBase_case", a1); }
   public static int CLoadBase_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1) { return global::Native.Get<int>((void*)a0, "CLoadBase_int_prop", a1); }
-  public static void CLoadBase_set_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1, int a2) { }
+  public static void CLoadBase_set_int_prop(global::Pellenex.Data.CLoadBase* a0, int a1, int a2) { global::Native.Set((void*)a0, "CLoadBase_int_prop", a2, a1); }
   public static global::Pellenex.Direction CLoadBase_direction(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<global::Pellenex.Direction>((void*)a0, "CLoadBase_direction"); }
-  public static void CLoadBase_set_direction(global::Pellenex.Data.CLoadBase* a0, global::Pellenex.Direction a1) { }
+  public static void CLoadBase_set_direction(global::Pellenex.Data.CLoadBase* a0, global::Pellenex.Direction a1) { global::Native.Set((void*)a0, "CLoadBase_direction", a1); }
   public static void Delete(void* a0, ulong a1) { }
   public static int CUnit_get_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1) { return global::Native.Get<int>((void*)a0, "CUnit_get_suffix", a1); }
-  public static void CUnit_set_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1, int a2) { }
-  public static void CEdgeLoad_set_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1, double a2) { }
+  public static void CUnit_set_suffix(global::Pellenex.Data.CUnit* a0, global::Pellenex.Dimension a1, int a2) { global::Native.Set((void*)a0, "CUnit_get_suffix", a2, a1); }
+  public static void CEdgeLoad_set_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1, double a2) { global::Native.Set((void*)a0, "CEdgeLoad_uni_val", a2, a1); }
   public static int CEdgeLoad_edge(global::Pellenex.Data.CEdgeLoad* a0) { return global::Native.Get<int>((void*)a0, "CEdgeLoad_edge"); }
-  public static void CEdgeLoad_set_edge(global::Pellenex.Data.CEdgeLoad* a0, int a1) { }
+  public static void CEdgeLoad_set_edge(global::Pellenex.Data.CEdgeLoad* a0, int a1) { global::Native.Set((void*)a0, "CEdgeLoad_edge", a1); }
   public static double CEdgeLoad_uni_val(global::Pellenex.Data.CEdgeLoad* a0, int a1) { return global::Native.Get<double>((void*)a0, "CEdgeLoad_uni_val", a1); }
-  public static void CNumFormat_set_num_format(global::Pellenex.Util.CNumFormat* a0, global::Pellenex.Util.NumFormat a1) { }
-  public static void CNumFormat_set_limiting_val(global::Pellenex.Util.CNumFormat* a0, double a1) { }
-  public static void CNumFormat_set_decimal_precision(global::Pellenex.Util.CNumFormat* a0, int a1, bool a2) { }
-  public static void CNumFormat_set_eng_sig_fig(global::Pellenex.Util.CNumFormat* a0, int a1) { }
-  public static void CNumFormat_set_sci_sig_fig(global::Pellenex.Util.CNumFormat* a0, int a1) { }
+  public static void CNumFormat_set_num_format(global::Pellenex.Util.CNumFormat* a0, global::Pellenex.Util.NumFormat a1) { global::Native.Set((void*)a0, "CNumFormat_num_format", a1); }
+  public static void CNumFormat_set_limiting_val(global::Pellenex.Util.CNumFormat* a0, double a1) { global::Native.Set((void*)a0, "CNumFormat_get_limiting_val", a1); }
+  public static void CNumFormat_set_decimal_precision(global::Pellenex.Util.CNumFormat* a0, int a1, bool a2) { global::Native.Set((void*)a0, "CNumFormat_get_decimal_precision", a1); }
+  public static void CNumFormat_set_eng_sig_fig(global::Pellenex.Util.CNumFormat* a0, int a1) { global::Native.Set((void*)a0, "CNumFormat_get_eng_sig_fig", a1); }
+  public static void CNumFormat_set_sci_sig_fig(global::Pellenex.Util.CNumFormat* a0, int a1) { global::Native.Set((void*)a0, "CNumFormat_get_sci_sig_fig", a1); }
   public static int CNumFormat_num_format(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<int>((void*)a0, "CNumFormat_num_format"); }
   public static int CNumFormat_get_eng_sig_fig(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<int>((void*)a0, "CNumFormat_get_eng_sig_fig"); }
   public static int CNumFormat_get_decimal_precision(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<int>((void*)a0, "CNumFormat_get_decimal_precision"); }
@@ -906,62 +906,62 @@ internal unsafe partial struct ExportWrapper {
   public static double CNumFormat_get_limiting_val(global::Pellenex.Util.CNumFormat* a0) { return global::Native.Get<double>((void*)a0, "CNumFormat_get_limiting_val"); }
   public static void COpView_update_op_data(global::Pellenex.Data.COpView* a0, int a1) { }
   public static void LoadPanel_destruct(global::Pellenex.Data.LoadPanel* a0) { }
-  public static void COpView_set_summary_off(global::Pellenex.Data.COpView* a0, bool a1) { }
-  public static void COpView_set_table_and_summary(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_summary_off(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_is_summary_off", a1); }
+  public static void COpView_set_table_and_summary(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_table_and_summary", a1); }
   public static bool COpView_by_case(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_case"); }
-  public static void COpView_set_by_case(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_by_case(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_by_case", a1); }
   public static bool COpView_by_group(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_group"); }
-  public static void COpView_set_by_group(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_by_group(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_by_group", a1); }
   public static bool COpView_by_property(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_by_property"); }
-  public static void COpView_set_by_property(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_by_property(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_by_property", a1); }
   public static bool COpView_omit_notes(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_omit_notes"); }
-  public static void NamedEntity_set_colour(global::Pellenex.NamedEntity* a0, uint a1) { }
-  public static void COpView_set_omit_notes(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void NamedEntity_set_colour(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Colour", a1); }
+  public static void COpView_set_omit_notes(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_omit_notes", a1); }
   public static bool COpView_is_table_off(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_table_off"); }
   public static int LoadPanel_prop_ref(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<int>((void*)a0, "LoadPanel_prop_ref"); }
-  public static void COpView_set_table_off(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_table_off(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_is_table_off", a1); }
   public static bool COpView_is_summary_off(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_summary_off"); }
-  public static void LoadPanel_set_prop_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { }
+  public static void LoadPanel_set_prop_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { global::Native.Set((void*)a0, "LoadPanel_prop_ref", a1); }
   public static int LoadPanel_grp_ref(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<int>((void*)a0, "LoadPanel_grp_ref"); }
   public static bool COpView_is_auto_disp(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_auto_disp"); }
-  public static void COpView_set_auto_disp(global::Pellenex.Data.COpView* a0, bool a1) { }
-  public static void LoadPanel_set_grp_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { }
+  public static void COpView_set_auto_disp(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_is_auto_disp", a1); }
+  public static void LoadPanel_set_grp_ref(global::Pellenex.Data.LoadPanel* a0, int a1) { global::Native.Set((void*)a0, "LoadPanel_grp_ref", a1); }
   public static bool COpView_is_auto_force(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_is_auto_force"); }
   public static double LoadPanel_orient_angle(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<double>((void*)a0, "LoadPanel_orient_angle"); }
-  public static void COpView_set_auto_force(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_auto_force(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_is_auto_force", a1); }
   public static bool COpView_detailed_truss_results(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_detailed_truss_results"); }
-  public static void LoadPanel_set_orient_angle(global::Pellenex.Data.LoadPanel* a0, double a1) { }
-  public static void COpView_set_detailed_truss_results(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void LoadPanel_set_orient_angle(global::Pellenex.Data.LoadPanel* a0, double a1) { global::Native.Set((void*)a0, "LoadPanel_orient_angle", a1); }
+  public static void COpView_set_detailed_truss_results(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_detailed_truss_results", a1); }
   public static bool LoadPanel_dummy(global::Pellenex.Data.LoadPanel* a0) { return global::Native.Get<bool>((void*)a0, "LoadPanel_dummy"); }
   public static bool COpView_centre_values(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_centre_values"); }
-  public static void LoadPanel_set_dummy(global::Pellenex.Data.LoadPanel* a0, bool a1) { }
-  public static void COpView_set_centre_values(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void LoadPanel_set_dummy(global::Pellenex.Data.LoadPanel* a0, bool a1) { global::Native.Set((void*)a0, "LoadPanel_dummy", a1); }
+  public static void COpView_set_centre_values(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_centre_values", a1); }
   public static bool COpView_element_averaging(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_element_averaging"); }
-  public static void COpView_set_element_averaging(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_element_averaging(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_element_averaging", a1); }
   public static bool COpView_include_name(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_include_name"); }
-  public static void COpView_set_include_name(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_include_name(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_include_name", a1); }
   public static bool COpView_with_message1_numbers(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_with_message1_numbers"); }
-  public static void COpView_set_with_message1_numbers(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_with_message1_numbers(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_with_message1_numbers", a1); }
   public static bool COpView_with_message1_names(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_with_message1_names"); }
-  public static void COpView_set_with_message1_names(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_with_message1_names(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_with_message1_names", a1); }
   public static bool COpView_envelope_subject_only(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_envelope_subject_only"); }
-  public static void COpView_set_envelope_subject_only(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_envelope_subject_only(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_envelope_subject_only", a1); }
   public static bool COpView_one_row_entity(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_one_row_entity"); }
-  public static void COpView_set_one_row_entity(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_one_row_entity(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_one_row_entity", a1); }
   public static bool COpView_repeat_columns(global::Pellenex.Data.COpView* a0) { return global::Native.Get<bool>((void*)a0, "COpView_repeat_columns"); }
-  public static void COpView_set_repeat_columns(global::Pellenex.Data.COpView* a0, bool a1) { }
+  public static void COpView_set_repeat_columns(global::Pellenex.Data.COpView* a0, bool a1) { global::Native.Set((void*)a0, "COpView_repeat_columns", a1); }
   public static global::Pellenex.Data.CUnit* COpView_units(global::Pellenex.Data.COpView* a0) { return (global::Pellenex.Data.CUnit*)global::Native.Ptr((void*)a0, "COpView_units"); }
-  public static void COpView_set_units(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.CUnit* a1) { }
+  public static void COpView_set_units(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.CUnit* a1) { global::Native.Set((void*)a0, "COpView_units", a1); }
   public static int COpView_sys_type(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_sys_type"); }
-  public static void COpView_set_sys_type(global::Pellenex.Data.COpView* a0, int a1) { }
+  public static void COpView_set_sys_type(global::Pellenex.Data.COpView* a0, int a1) { global::Native.Set((void*)a0, "COpView_sys_type", a1); }
   public static global::Pellenex.Data.El2DLayer COpView_el_2d_layer(global::Pellenex.Data.COpView* a0) { return global::Native.Get<global::Pellenex.Data.El2DLayer>((void*)a0, "COpView_el_2d_layer"); }
-  public static void COpView_set_el_2d_layer(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.El2DLayer a1) { }
+  public static void COpView_set_el_2d_layer(global::Pellenex.Data.COpView* a0, global::Pellenex.Data.El2DLayer a1) { global::Native.Set((void*)a0, "COpView_el_2d_layer", a1); }
   public static int COpView_disp_points(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_disp_points"); }
-  public static void COpView_set_disp_points(global::Pellenex.Data.COpView* a0, int a1) { }
+  public static void COpView_set_disp_points(global::Pellenex.Data.COpView* a0, int a1) { global::Native.Set((void*)a0, "COpView_disp_points", a1); }
   public static int COpView_force_points(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_force_points"); }
-  public static void COpView_set_force_points(global::Pellenex.Data.COpView* a0, int a1) { }
+  public static void COpView_set_force_points(global::Pellenex.Data.COpView* a0, int a1) { global::Native.Set((void*)a0, "COpView_force_points", a1); }
   public static void CEdgeLoad_destruct(global::Pellenex.Data.CEdgeLoad* a0) { }
-  public static void COpView_set_num_format(global::Pellenex.Data.COpView* a0, global::Pellenex.Util.CNumFormat* a1) { }
+  public static void COpView_set_num_format(global::Pellenex.Data.COpView* a0, global::Pellenex.Util.CNumFormat* a1) { global::Native.Set((void*)a0, "COpView_num_format", a1); }
   public static int COpView_size(global::Pellenex.Data.COpView* a0) { return global::Native.Get<int>((void*)a0, "COpView_size"); }
   public static global::Pellenex.Data.COpView.SOpData* COpView_op_data(global::Pellenex.Data.COpView* a0, int a1) { return (global::Pellenex.Data.COpView.SOpData*)global::Native.Ptr((void*)a0, "COpView_op_data", a1); }
   public static int CLoadBase_upcast_NamedEntity(global::Pellenex.Data.CLoadBase* a0) { return global::Native.Get<int>((void*)a0, "CLoadBase_upcast_NamedEntity"); }
@@ -1086,7 +1086,7 @@ internal unsafe partial struct NamedEntity {
   public global::ATL.AtlBlock8* GetName() { return (global::ATL.AtlBlock8*)global::Native.Ptr(global::Native.Addr(ref this), "Name"); }
   public void Destruct() { }
   public void Destroy() { }
-  public static void set_Colour(global::Pellenex.NamedEntity* a0, uint a1) { }
+  public static void set_Colour(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Colour", a1); }
   public static int Name(global::Pellenex.NamedEntity* a0) { return global::Native.Get<int>((void*)a0, "Name"); }
 }
 }

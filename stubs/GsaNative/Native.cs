@@ -41,10 +41,12 @@ internal static unsafe class Native
     return default(T);
   }
 
-  // A value set where a pointer member was read goes into that member's memory, so the pointer sees it.
+  // A value set where a pointer member was read goes into that member's memory, so the pointer sees it;
+  // an enum is kept as its number, as native memory holds it.
   public static void Set(void* id, string key, object value, params object[] index)
   {
     string k = Key(id, key, index);
+    if (value is Enum) value = System.Convert.ChangeType(value, Enum.GetUnderlyingType(value.GetType()));
     if (value != null && value.GetType().IsPrimitive && s_values.TryGetValue(k, out object v) && v is IntPtr block)
       Marshal.StructureToPtr(value, block, false);
     else

@@ -22,7 +22,8 @@ namespace GsaAPI
   public enum StressUnit { }
   public enum SupportType { }
   public enum TemperatureUnit { }
-  public enum TimeUnit { Millisecond, Second, Year }
+  // UiUnits stores a medium or long time unit one step down and value 0 as Second: Second is 0 and Millisecond 1.
+  public enum TimeUnit { Second, Millisecond, Year }
   public enum TorsionalRestraint { Friction, Full, None, Partial }
   public enum TranslationalRestraint { Full, None }
   public enum VelocityUnit { }
