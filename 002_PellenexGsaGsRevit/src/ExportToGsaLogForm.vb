@@ -1227,8 +1227,8 @@ Public Class ExportToGsaLogForm
     End Sub
 
     ''' <summary>
-    ''' Returns the grid plane number of the mapped level nearest to elev, or 1 when no mapped level
-    ''' matches.
+    ''' Returns the grid plane number of the mapped level nearest to elev (in metres, as the loads'
+    ''' points are), or 1 when no mapped level matches.
     ''' </summary>
     Private Function NearestGrid(ByVal elev As Double) As Integer
         Dim zMap As New SortedList(Of Double, String)
@@ -1239,7 +1239,7 @@ Public Class ExportToGsaLogForm
             If Not (rvtLevel Is Nothing) Then
                 ' SortedList.Add throws ArgumentException when two mapped levels share the same
                 ' elevation.
-                zMap.Add(rvtLevel.Elevation, rvtLevel.UniqueId)
+                zMap.Add(rvtLevel.Elevation * m_RevitftToGSASI, rvtLevel.UniqueId)
             End If
         Next
 

@@ -1459,8 +1459,8 @@ Partial Class ImportFromGsaForm
         'SplitContainer1.Panel2
         '
         Me.SplitContainer1.Panel2.Controls.Add(Me.LabelLegend)
-        Me.SplitContainer1.Size = New System.Drawing.Size(0, 0)
-        Me.SplitContainer1.SplitterDistance = 25
+        Me.SplitContainer1.Size = New System.Drawing.Size(1372, 798)
+        Me.SplitContainer1.SplitterDistance = 369
         Me.SplitContainer1.TabIndex = 5
         '
         'TabsectionGrid2d

@@ -146,7 +146,7 @@ Public Class ImportFromGsaLogForm
         m_bslabForceUpdate = gsaform.chkForceUpdate.Checked
 
         m_bUpdateOrientation = gsaform.chkOrientation.Checked
-        m_bGridImport = gsaform.chkGridUpdate.Checked
+        m_bGridImport = gsaform.chkGridImport.Checked
         m_bGridUpdate = gsaform.chkGridUpdate.Checked
         m_bUpdateSection = gsaform.chkSections.Checked
         m_UseDesignLayer = gsaform.RadioButton_DesLayer.Checked

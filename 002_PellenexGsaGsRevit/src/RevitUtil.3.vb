@@ -623,7 +623,6 @@ Partial Public Class RevitUtil
         Dim Document As DB.Document = revit.ActiveUIDocument.Document
         Dim familySymbol As DB.FamilySymbol = Nothing
         Dim fullFileName As String = FindFile(revit, fileName)
-        fullFileName = fullFileName & fileName
         ' When no file is found, an existing type with the same name in any family is accepted
         ' instead. Its name and uid are then written back below.
         If File.Exists(fullFileName) = False Then

@@ -475,9 +475,7 @@ Partial Public Class RevitUtil
                         searchKeyArr(0) = FoundRecordRow(0)
                         searchKeyArr(1) = FoundRecordRow(1)
 
-                        ' Rows.Find with a single key needs dtable to have a one-column primary
-                        ' key on the section description. Without one it throws, and the whole
-                        ' import ends with the generic failure message.
+                        ' Rows.Find looks the description up by the table's one-column primary key.
                         Dim rowCheck As DataRow = dtable.Rows.Find(FoundRecordRow(0))
                         If (rowCheck IsNot Nothing) Then
                           rowCheck(1) = FoundRecordRow(1)
@@ -616,7 +614,7 @@ Partial Public Class RevitUtil
 
             If (StartRowIndex < ExcisitingGridElementCount) Then
 
-              ' Find needs the same primary key on column 0. While the paste position is still
+              ' Find looks the description up by the primary key. While the paste position is still
               ' within the rows the table had at the start, a matching description is overwritten
               ' in place and anything else is appended.
               Dim rowCheck As DataRow = dtable.Rows.Find(FoundRecordRow(0))

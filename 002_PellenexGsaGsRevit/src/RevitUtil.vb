@@ -354,6 +354,7 @@ Partial Public Class RevitUtil
     End Try
 
     If gsa_mappings_field IsNot Nothing Then
+      gView.DataSource = Nothing
       table.Rows.Clear()
       For Each str As String In gsa_mappings_field
         ' Entries are "revit_to_gsa", matching what SaveHighLevelMapping writes. A value that

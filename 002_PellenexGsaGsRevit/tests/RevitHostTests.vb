@@ -55,6 +55,9 @@ Public Class RevitHostTests
         ' the slab's area load, on a polyline of its outline
         Assert.Equal("-100", Records(gwb, "LOAD_GRID_AREA").Single()(7))
         Assert.Contains("(5.999988,4.9999392)", Records(gwb, "POLYLINE").Single()(3))
+        ' it lies on the second level, so on the grid surface of that level's grid plane
+        Dim surface = Records(gwb, "GRID_SURFACE").Single(Function(s) s(1) = Records(gwb, "LOAD_GRID_AREA").Single()(3))
+        Assert.Equal("Revit Level 'Level 2'", Records(gwb, "GRID_PLANE").Single(Function(p) p(1) = surface(3))(2))
         ' the second level is at 13.123 ft = 4.0 m
         Assert.Equal(3.99989, Double.Parse(Records(gwb, "NODE")(1)(6), Globalization.CultureInfo.InvariantCulture), 4)
     End Sub
@@ -70,6 +73,8 @@ Public Class RevitHostTests
         Assert.Equal(4, saved.Count(Function(l) l.StartsWith("beam|UB-Universal Beams|UB406x178x54|First floor")))
         ' GSA metres come in as Revit feet: the 6 m bay is 19.685 ft
         Assert.Contains(saved, Function(l) l.StartsWith("beam|") AndAlso l.Contains("|19.685039,0,13.12336|"))
+        ' the grid lines too, with the Grid Import box as it starts (ticked) and Grid Update not
+        Assert.Equal({"grid||0,0,0|19.685039,0,0", "grid||0,0,0|0,16.404199,0"}, saved.Where(Function(l) l.StartsWith("grid|")).ToArray())
         ' the import writes its sync data (the model sid) back to the GSA file
         Assert.Single(Records(Path.Combine(dir, "run.gwb"), "SID_MODEL"))
     End Sub

@@ -40,7 +40,7 @@ Namespace Global.WizardBase
 
         Public ReadOnly WizardSteps As New List(Of WizardStep)
         Private ReadOnly stepHost As New Panel With {.Dock = DockStyle.Fill}
-        Private ReadOnly buttonBar As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 36, .FlowDirection = FlowDirection.RightToLeft}
+        Private ReadOnly buttonBar As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .AutoSize = True, .FlowDirection = FlowDirection.RightToLeft}
         Public ReadOnly CancelButton As New Button With {.Name = "CancelButton", .Text = "Cancel"}
         Public ReadOnly NextButton As New Button With {.Name = "NextButton", .Text = "Next >"}
         Public ReadOnly BackButton As New Button With {.Name = "BackButton", .Text = "< Back"}
@@ -56,6 +56,10 @@ Namespace Global.WizardBase
 
         Public Sub New()
             buttonBar.Controls.AddRange(New Control() {CancelButton, NextButton, BackButton, HelpButton, EulaButton})
+            ' Each button keeps at least the size its caption needs when the form scales.
+            For Each b As Button In buttonBar.Controls
+                b.AutoSize = True
+            Next
             Controls.Add(stepHost)
             Controls.Add(buttonBar)
             AddHandler NextButton.Click, AddressOf OnNext

@@ -20,6 +20,8 @@ Public Class mappingsDataSet
         table.Columns.Add("GSA_Section_Description", GetType(String))
         table.Columns.Add("Revit_Family_Type", GetType(String))
         table.Columns.Add("Revit_Family", GetType(String))
+        ' RevitUtil finds a mapping row by its section description (Rows.Find).
+        table.PrimaryKey = {table.Columns(0)}
         Return table
     End Function
 End Class
@@ -50,9 +52,32 @@ Namespace mappingsDataSetTableAdapters
             Return a
         End Function
 
+        ''' <summary>
+        ''' The grids that show the table let go of it while it fills: Mono's grid loses the rows that
+        ''' reach a bound, empty table (it takes the first for its new-row line).
+        ''' </summary>
         Public Function Fill(ByVal table As DataTable) As Integer
             If ClearBeforeFill Then table.Clear()
-            Return Adapter().Fill(table)
+            Dim bound = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) Grids(f)).Where(Function(g) Shows(g, table)).ToList()
+            Dim sources = bound.Select(Function(g) g.DataSource).ToList()
+            bound.ForEach(Sub(g) g.DataSource = Nothing)
+            Try
+                Return Adapter().Fill(table)
+            Finally
+                For i = 0 To bound.Count - 1
+                    bound(i).DataSource = sources(i)
+                Next
+            End Try
+        End Function
+
+        Private Shared Function Shows(ByVal grid As DataGridView, ByVal table As DataTable) As Boolean
+            Dim list As Object = ListBindingHelper.GetList(grid.DataSource, grid.DataMember)
+            If TypeOf list Is BindingSource Then list = CType(list, BindingSource).List
+            Return TypeOf list Is DataView AndAlso CType(list, DataView).Table Is table
+        End Function
+
+        Private Shared Function Grids(ByVal parent As Control) As IEnumerable(Of DataGridView)
+            Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is DataGridView, {CType(c, DataGridView)}, Grids(c)))
         End Function
 
         Public Function Update(ByVal table As DataTable) As Integer

@@ -1,0 +1,47 @@
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.UI
+
+''' <summary>The add-in's section mappings and family types, on the Revit stand-in.</summary>
+Public Class MappingTests
+
+    Private Shared Function Project() As UIApplication
+        Dim app As New Autodesk.Revit.ApplicationServices.Application()
+        app.LibraryPaths("Families") = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "example", "families")
+        Return New UIApplication(app, New Document())
+    End Function
+
+    <Fact>
+    Public Sub HighLevelMappingsSavedInTheProjectShowInItsGridAgain()
+        Dim uiApp = Project()
+        Dim edited As New DataGridView()
+        edited.Columns.Add("gsa", "GSA Format")
+        edited.Columns.Add("revit", "Revit Format")
+        edited.Rows.Add("CAT UB UB[d]", "UB-Universal Beams>UB[d]")
+        Assert.True(RevitUtil.SaveHighLevelMapping(uiApp, edited))
+        Dim table As New DataTable()
+        table.Columns.Add("GSA Format")
+        table.Columns.Add("Revit Format")
+        Using form As New Form()
+            Dim grid As New DataGridView()
+            form.Controls.Add(grid)
+            form.Show()
+            Assert.True(RevitUtil.LoadHighLevelMapping(uiApp, grid, table))
+            Application.DoEvents()
+            ' the saved row, then the grid's line for a new one
+            Assert.Equal(2, grid.Rows.Count)
+            Assert.Equal({"CAT UB UB[d]", "UB-Universal Beams>UB[d]"}, {grid.Rows(0).Cells(0).Value, grid.Rows(0).Cells(1).Value})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub A2DFamilyTypeLoadsFromTheFileTheLibrarySearchFinds()
+        Dim uiApp = Project()
+        Dim name As String = "UB406x178x54", uid As String = ""
+        Assert.True(RevitUtil.LoadFamilySymbol2D(uiApp, name, "UB-Universal Beams.rfa", uid, False))
+        Assert.Equal("UB-Universal Beams>UB406x178x54", name)
+        Assert.NotEmpty(uid)
+        ' no such file in the library and no such type in the project
+        Assert.False(RevitUtil.LoadFamilySymbol2D(uiApp, "Slab 300", "Slabs.rfa", uid, False))
+    End Sub
+
+End Class
