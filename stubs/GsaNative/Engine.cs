@@ -304,8 +304,8 @@ internal unsafe partial class Module1 {
   public static void buw(global::std.NativeOwnedPointer* a0) { }
   internal static int wmemcmp(char* a0, char* a1, ulong a2) { return global::Native.Get<int>(null, "wmemcmp", (long)a0, (long)a1, a2); }
   internal static void dkr(long a0) { }
-  public static bool ebv(global::Pellenex.Data.CMember* a0) { return global::Native.Get<bool>((void*)a0, "eef"); }
-  public static void ebt(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "eef", a1); }
+  public static bool ebv(global::Pellenex.Data.CMember* a0) { return eef(a0); }
+  public static void ebt(global::Pellenex.Data.CMember* a0, bool a1) { eed(a0, a1); }
   public static void delete(global::Pellenex.CDesignTask* a0, ulong a1) { }
   public static void dsy(global::Pellenex.Data.CMember* a0) { }
   public static void delete(global::Pellenex.Data.CMember* a0, ulong a1) { }
@@ -377,12 +377,12 @@ internal unsafe partial class Module1 {
   public static void edu(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "edv", a1); }
   public static bool edt(global::Pellenex.Data.CMember* a0) { return global::Native.Get<bool>((void*)a0, "edt"); }
   public static void eds(global::Pellenex.Data.CMember* a0, bool a1) { global::Native.Set((void*)a0, "edt", a1); }
-  public static double dvo(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtf"); }
-  public static void dvn(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtf", a1); }
-  public static double dvm(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtd"); }
-  public static void dvl(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtd", a1); }
-  public static double dvk(global::Pellenex.Data.CMember* a0) { return global::Native.Get<double>((void*)a0, "dtb"); }
-  public static void dvj(global::Pellenex.Data.CMember* a0, double a1) { global::Native.Set((void*)a0, "dtb", a1); }
+  public static double dvo(global::Pellenex.Data.CMember* a0) { return dtf(a0); }
+  public static void dvn(global::Pellenex.Data.CMember* a0, double a1) { dte(a0, a1); }
+  public static double dvm(global::Pellenex.Data.CMember* a0) { return dtd(a0); }
+  public static void dvl(global::Pellenex.Data.CMember* a0, double a1) { dtc(a0, a1); }
+  public static double dvk(global::Pellenex.Data.CMember* a0) { return dtb(a0); }
+  public static void dvj(global::Pellenex.Data.CMember* a0, double a1) { dta(a0, a1); }
   internal static void bhd(global::Block48Slot01* a0, ulong a1) { }
   internal static void bhd(global::wk* a0, ulong a1) { }
   internal static void bhd(global::Block48Slot02* a0, ulong a1) { }
@@ -483,16 +483,16 @@ internal unsafe partial class Module1 {
   public static void efv(global::Pellenex.Data.CNodeLoad* a0) { }
   public static void dqg(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Colour", a1); }
   public static global::Pellenex.Data.COffset* eeg(global::Pellenex.Data.CMember* a0) { return (global::Pellenex.Data.COffset*)global::Native.Ptr((void*)a0, "eeg"); }
-  public static void dwr(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edy", a1); }
-  public static void dwq(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edx", a1); }
-  public static void dwp(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edw", a1); }
-  public static void dwo(global::Pellenex.Data.COffset* a0, double a1) { global::Native.Set((void*)a0, "edv", a1); }
-  public static void eee(global::Pellenex.Data.COffset* a0, int a1, bool a2) { global::Native.Set((void*)a0, "eaw", a2, a1); }
+  public static void dwr(global::Pellenex.Data.COffset* a0, double a1) { dui(a0, a1); }
+  public static void dwq(global::Pellenex.Data.COffset* a0, double a1) { duh(a0, a1); }
+  public static void dwp(global::Pellenex.Data.COffset* a0, double a1) { dug(a0, a1); }
+  public static void dwo(global::Pellenex.Data.COffset* a0, double a1) { duf(a0, a1); }
+  public static void eee(global::Pellenex.Data.COffset* a0, int a1, bool a2) { ebu(a0, a1, a2); }
   public static void ecp(global::Pellenex.Data.CRestraint* a0) { global::Native.Set((void*)a0, "Flags", 0); }
   public static void dtm(global::Pellenex.Data.CRestraint* a0, int a1) { global::Native.Set((void*)a0, "Flags", global::Native.Get<int>((void*)a0, "Flags") | a1); }
   public static global::Pellenex.Data.CMember.RestraintOption edj(global::Pellenex.Data.CMember* a0) { return global::Native.Get<global::Pellenex.Data.CMember.RestraintOption>((void*)a0, "edj"); }
-  public static global::Pellenex.Data.CRestraint* dwb(global::Pellenex.Data.CMember* a0, int a1) { return (global::Pellenex.Data.CRestraint*)global::Native.Ptr((void*)a0, "dts", a1); }
-  public static void dwa(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { global::Native.Set((void*)a0, "dts", a2, a1); }
+  public static global::Pellenex.Data.CRestraint* dwb(global::Pellenex.Data.CMember* a0, int a1) { return dts(a0, a1); }
+  public static void dwa(global::Pellenex.Data.CMember* a0, int a1, global::Pellenex.Data.CRestraint* a2) { dtr(a0, a1, a2); }
   public static global::Pellenex.CMemberInternalRestraint* dwf(global::Pellenex.Data.CMember* a0) { return (global::Pellenex.CMemberInternalRestraint*)global::Native.Ptr((void*)a0, "dwf"); }
   public static void dvs(global::Pellenex.Data.CMember* a0, global::Pellenex.CMemberInternalRestraint* a1) { global::Native.Set((void*)a0, "dwf", a1); }
   public static void edi(global::Pellenex.Data.CMember* a0, global::Pellenex.Data.CMember.RestraintOption a1) { global::Native.Set((void*)a0, "edj", a1); }
