@@ -2270,12 +2270,12 @@ Public Class ImportFromGsaLogForm
 
                 Dim lvlBaseId As ElementId = Nothing
                 Dim lvlTopId As ElementId = Nothing
-                paramBase = column.Parameter(BuiltInParameter.FAMILY_LEVEL_PARAM)
+                paramBase = column.Parameter(BuiltInParameter.FAMILY_BASE_LEVEL_PARAM)
                 If (paramBase IsNot Nothing) Then
                     lvlBaseId = paramBase.AsElementId()
                 End If
 
-                paramTop = column.Parameter(BuiltInParameter.FAMILY_BASE_LEVEL_PARAM)
+                paramTop = column.Parameter(BuiltInParameter.FAMILY_TOP_LEVEL_PARAM)
                 If (paramTop IsNot Nothing) Then
                     lvlTopId = paramTop.AsElementId()
                 End If
@@ -2293,8 +2293,8 @@ Public Class ImportFromGsaLogForm
                 End If
 
 
-                If (Not Utils.IsApproxEqual(StartLocation.Z, nodeStart.Z, m_TolCoorComparison)) Then
-                    Dim newPropertyValue As Double = nodeStart.Z - dTopElev
+                If (Not Utils.IsApproxEqual(Endlocation.Z, nodeEnd.Z, m_TolCoorComparison)) Then
+                    Dim newPropertyValue As Double = nodeEnd.Z - dTopElev
                     paramTop = column.Parameter(BuiltInParameter.FAMILY_TOP_LEVEL_OFFSET_PARAM)
                     If (paramTop IsNot Nothing) Then
                         paramTop.Set(newPropertyValue)
@@ -2302,8 +2302,8 @@ Public Class ImportFromGsaLogForm
                     End If
                 End If
 
-                If (Not Utils.IsApproxEqual(Endlocation.Z, nodeEnd.Z, m_TolCoorComparison)) Then
-                    Dim newPropertyValue As Double = nodeEnd.Z - dBaseElev
+                If (Not Utils.IsApproxEqual(StartLocation.Z, nodeStart.Z, m_TolCoorComparison)) Then
+                    Dim newPropertyValue As Double = nodeStart.Z - dBaseElev
                     paramBase = column.Parameter(BuiltInParameter.FAMILY_BASE_LEVEL_OFFSET_PARAM)
                     If (paramBase IsNot Nothing) Then
                         paramBase.Set(newPropertyValue)

@@ -52,6 +52,8 @@ Public Class RevitHostTests
         ' sections named from the mapping database, materials from the structural assets
         Assert.Equal({"CAT UC UC203x203x46", "CAT UB UB305x165x40"}, Records(gwb, "PROP_SEC").Select(Function(s) s(6)).ToArray())
         Assert.Equal({"MT_STEEL", "MT_CONCRETE"}, Records(gwb, "MAT").Select(Function(m) m(3)).ToArray())
+        ' both sections are steel, as their types' material is
+        Assert.All(Records(gwb, "PROP_SEC"), Sub(s) Assert.Equal(Pellenex.Gsa.DotNetHelpers.GsaComUtil.MembMat.mmSTEEL, [Enum].Parse(GetType(Pellenex.Gsa.DotNetHelpers.GsaComUtil.MembMat), s(4))))
         ' the slab's area load, on a polyline of its outline
         Assert.Equal("-100", Records(gwb, "LOAD_GRID_AREA").Single()(7))
         Assert.Contains("(5.999988,4.9999392)", Records(gwb, "POLYLINE").Single()(3))
@@ -63,20 +65,43 @@ Public Class RevitHostTests
     End Sub
 
     <Fact>
-    Public Sub ImportCreatesTheMembersOfBothSectionsAsColumnsAndBeams()
+    Public Sub ImportCreatesTheMembersOfBothMappedSectionsAsColumnsAndBeams()
         Dim dir As String = Work()
         IO.File.Copy(Path.Combine(dir, "import.gwa"), Path.Combine(dir, "run.gwb"))
+        ' the third section maps to no type: its member is left out when the user does not map it
         Assert.Equal(0, Run(dir, "import", "empty.txt", "--out", "saved.txt", "--press",
-            "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=run.gwb;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
+            "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=run.gwb;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;MessageBoxForm.No;ImportFromGsaLogForm.closeButton"))
         Dim saved As String() = IO.File.ReadAllLines(Path.Combine(dir, "saved.txt"))
         Assert.Equal(4, saved.Count(Function(l) l.StartsWith("column|UC-Universal Columns|UC254x254x73|Ground|First floor")))
+        Assert.Equal(4, saved.Count(Function(l) l.StartsWith("beam|")))
         Assert.Equal(4, saved.Count(Function(l) l.StartsWith("beam|UB-Universal Beams|UB406x178x54|First floor")))
-        ' GSA metres come in as Revit feet: the 6 m bay is 19.685 ft
+        ' GSA metres come in as Revit feet: the 6 m bay is 19.685 ft, and a column reaches the first floor at 4 m
         Assert.Contains(saved, Function(l) l.StartsWith("beam|") AndAlso l.Contains("|19.685039,0,13.12336|"))
+        Assert.Contains(saved, Function(l) l.StartsWith("column|") AndAlso l.EndsWith("|19.685039,0,0|19.685039,0,13.12336"))
         ' the grid lines too, with the Grid Import box as it starts (ticked) and Grid Update not
-        Assert.Equal({"grid||0,0,0|19.685039,0,0", "grid||0,0,0|0,16.404199,0"}, saved.Where(Function(l) l.StartsWith("grid|")).ToArray())
+        Assert.Equal({"grid|1|0,0,0|19.685039,0,0", "grid|2|0,0,0|0,16.404199,0"}, saved.Where(Function(l) l.StartsWith("grid|")).ToArray())
         ' the import writes its sync data (the model sid) back to the GSA file
         Assert.Single(Records(Path.Combine(dir, "run.gwb"), "SID_MODEL"))
+    End Sub
+
+    <Fact>
+    Public Sub AnUnmappedSectionComesInAsANewTypeThroughAHighLevelMapping()
+        Dim dir As String = Work()
+        IO.File.Copy(Path.Combine(dir, "import.gwa"), Path.Combine(dir, "run.gwb"))
+        ' CAT UB UB533x210x92 is in no mapping table; the row typed on the mappings page maps its numbers
+        ' onto a type of the beam family, whose first type loaded (UB406x178x54) is the template
+        Assert.Equal(0, Run(dir, "import", "empty.txt", "--out", "saved.txt", "--press",
+            "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=run.gwb;ImportFromGsaForm.NextButton;" &
+            "ImportFromGsaForm.grdHighLevelMapping[0,0]=CAT UB UB[h][b][m];ImportFromGsaForm.grdHighLevelMapping[0,1]=UB-Universal Beams[h][b][m];" &
+            "ImportFromGsaForm.NextButton;FamilyCreation.btnOK;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
+        Dim saved As String() = IO.File.ReadAllLines(Path.Combine(dir, "saved.txt"))
+        ' the new type has the section's depth and width, 533 mm and 210 mm, in feet
+        Dim sizes = saved.Single(Function(l) l.StartsWith("symbol|UB-Universal Beams|UB533x210x92_gsa_prop3|")).Split("|"c)(5).Split(";"c) _
+            .ToDictionary(Function(p) p.Split("="c)(0), Function(p) Double.Parse(p.Split("="c)(1), Globalization.CultureInfo.InvariantCulture))
+        Assert.Equal(533 / 304.8, sizes("h:PG_STRUCTURAL_SECTION_GEOMETRY"), 6)
+        Assert.Equal(210 / 304.8, sizes("b:PG_STRUCTURAL_SECTION_GEOMETRY"), 6)
+        ' and the section's member comes in with it
+        Assert.Single(saved.Where(Function(l) l.StartsWith("beam|UB-Universal Beams|UB533x210x92_gsa_prop3|First floor|0,0,13.12336|19.685039,16.404199,13.12336")))
     End Sub
 
     <Fact>
@@ -88,14 +113,26 @@ Public Class RevitHostTests
     End Sub
 
     <Fact>
-    Public Sub UpdateFromTheExportedFileFindsEveryElementByItsSid()
+    Public Sub UpdateFromTheExportedFileFindsEveryElementByItsSidAndMovesAColumnMovedInGsa()
         Dim dir As String = Work()
         Assert.Equal(0, Run(dir, "export", "model.txt", "--out", "exported.txt", "--press", "ExportToGsaForm.okButton;ModifyMapping.btnOK;ExportToGsaLogForm.closeButton"))
+        ' in GSA, the column at the origin moves 1 m along -x and its foot rises 0.5 m
+        Dim gwb As String = Path.Combine(dir, "model.gwb")
+        IO.File.WriteAllLines(gwb, IO.File.ReadAllLines(gwb).Select(Function(l) l.Split(ControlChars.Tab)).Select(Function(f)
+            If f(0) = "NODE" AndAlso (f(1) = "1" OrElse f(1) = "2") Then f(4) = "-1"
+            If f(0) = "NODE" AndAlso f(1) = "1" Then f(6) = "0.5"
+            Return String.Join(ControlChars.Tab, f)
+        End Function))
         Assert.Equal(0, Run(dir, "update", "model.txt", "--out", "updated.txt", "--press",
             "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=model.gwb;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
-        ' the export's model sid is read back, and nothing changed in GSA, so nothing is created twice
+        ' the export's model sid is read back, so nothing is created twice
         Assert.DoesNotContain("not exported from a GsRevit session", IO.File.ReadAllText(Path.Combine(dir, "model.rtf")))
-        Assert.Equal(IO.File.ReadAllLines(Path.Combine(dir, "exported.txt")), IO.File.ReadAllLines(Path.Combine(dir, "updated.txt")))
+        Dim exported As String() = IO.File.ReadAllLines(Path.Combine(dir, "exported.txt")), updated As String() = IO.File.ReadAllLines(Path.Combine(dir, "updated.txt"))
+        Assert.Equal(exported.Length, updated.Length)
+        ' the column, from its raised foot to its top level, and the two beams on its top
+        Assert.Contains("column|UC-Universal Columns|UC203x203x46|Level 1|Level 2|-3.28084,0,1.64042|-3.28084,0,13.123", updated)
+        Assert.Equal(3, updated.Except(exported).Count())
+        Assert.Equal(2, updated.Count(Function(l) l.StartsWith("beam|") AndAlso l.Contains("-3.28084,0,13.123")))
     End Sub
 
 End Class

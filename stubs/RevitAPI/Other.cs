@@ -17,11 +17,13 @@ namespace Autodesk.Revit.DB.Structure
     /// <summary>The analytical line of a column or beam: its curve, ends and parameters.</summary>
     public class AnalyticalModel
     {
-        public AnalyticalModel(Curve curve) { Curve = curve; }
+        /// <summary>The analytical line of a column or beam, which follows where the element stands.</summary>
+        public AnalyticalModel(Func<Curve> curve) { curveOf = curve; }
         /// <summary>The analytical surface of a floor or wall.</summary>
         public AnalyticalModel(GeometryElement surface) { surfaceGeometry = surface; }
         readonly GeometryElement surfaceGeometry;
-        public Curve Curve { get; set; }
+        readonly Func<Curve> curveOf;
+        public Curve Curve => curveOf?.Invoke();
         public bool IsSingleCurve() => Curve != null;
         public Curve GetCurve() => Curve;
         public bool CanHaveRigidLinks() => false;
@@ -135,18 +137,19 @@ namespace Autodesk.Revit.Creation
         readonly DB.Document doc;
         internal Document(DB.Document d) { doc = d; }
 
-        FamilyInstance Instance(FamilySymbol symbol, Level level, DB.Structure.StructuralType type, Location loc, Curve curve)
+        FamilyInstance Instance(FamilySymbol symbol, Level level, DB.Structure.StructuralType type, Location loc)
         {
             var cat = type == DB.Structure.StructuralType.Column ? BuiltInCategory.OST_StructuralColumns : BuiltInCategory.OST_StructuralFraming;
             var fi = new FamilyInstance { Symbol = symbol, StructuralType = type, Location = loc, LevelId = level?.Id ?? ElementId.InvalidElementId, Category = DB.Category.All[cat] };
             doc.Add(fi);
-            fi.AnalyticalModel = new DB.Structure.AnalyticalModel(curve);
+            fi.AnalyticalModel = new DB.Structure.AnalyticalModel(() => fi.Location is LocationPoint ? ColumnLine(fi) : ((LocationCurve)fi.Location).Curve);
             if (type == DB.Structure.StructuralType.Column)
             {
                 fi.AddParameter(BuiltInParameter.FAMILY_BASE_LEVEL_PARAM, StorageType.ElementId, fi.LevelId);
                 fi.AddParameter(BuiltInParameter.FAMILY_BASE_LEVEL_OFFSET_PARAM, StorageType.Double, 0.0);
                 fi.AddParameter(BuiltInParameter.FAMILY_TOP_LEVEL_PARAM, StorageType.ElementId, fi.LevelId);
-                fi.AddParameter(BuiltInParameter.FAMILY_TOP_LEVEL_OFFSET_PARAM, StorageType.Double, 0.0);
+                // a new column stands 10 ft above its level until its top is set
+                fi.AddParameter(BuiltInParameter.FAMILY_TOP_LEVEL_OFFSET_PARAM, StorageType.Double, loc is LocationPoint ? 10.0 : 0.0);
             }
             else
             {
@@ -156,9 +159,19 @@ namespace Autodesk.Revit.Creation
             return fi;
         }
         public FamilyInstance NewFamilyInstance(Curve curve, FamilySymbol symbol, Level level, DB.Structure.StructuralType type) =>
-            Instance(symbol, level, type, new LocationCurve(curve), curve);
+            Instance(symbol, level, type, new LocationCurve(curve));
         public FamilyInstance NewFamilyInstance(XYZ point, FamilySymbol symbol, Level level, DB.Structure.StructuralType type) =>
-            Instance(symbol, level, type, new LocationPoint(point), Line.CreateBound(point, point + new XYZ(0, 0, 10)));
+            Instance(symbol, level, type, new LocationPoint(point));
+
+        /// <summary>A column placed at a point spans its base level plus base offset to its top level plus top offset.</summary>
+        static Curve ColumnLine(FamilyInstance fi)
+        {
+            double Z(BuiltInParameter level, BuiltInParameter offset) =>
+                ((fi.Document.GetElement(fi.get_Parameter(level).AsElementId()) as Level)?.Elevation ?? 0) + fi.get_Parameter(offset).AsDouble();
+            var p = ((LocationPoint)fi.Location).Point;
+            return Line.CreateBound(new XYZ(p.X, p.Y, Z(BuiltInParameter.FAMILY_BASE_LEVEL_PARAM, BuiltInParameter.FAMILY_BASE_LEVEL_OFFSET_PARAM)),
+                new XYZ(p.X, p.Y, Z(BuiltInParameter.FAMILY_TOP_LEVEL_PARAM, BuiltInParameter.FAMILY_TOP_LEVEL_OFFSET_PARAM)));
+        }
 
         public Floor NewFloor(CurveArray profile, FloorType type, Level level, bool structural)
         {
