@@ -26,7 +26,7 @@ Public Class ExportToGsa
 
             m_revitObj.Application.GetLibraryPaths()
 
-            Dim MainForm As New ExportToGsaForm(Me)
+            Using MainForm As New ExportToGsaForm(Me)
             Try
                 MainForm.ShowDialog()
             Catch ex As Exception
@@ -39,7 +39,7 @@ Public Class ExportToGsa
             ' The export runs only if the settings dialog was confirmed; otherwise nothing changes
             ' and the transaction still commits.
             If MainForm.m_bDo = True Then
-                Dim LogForm As New ExportToGsaLogForm(m_revitObj, MainForm)
+                Using LogForm As New ExportToGsaLogForm(m_revitObj, MainForm)
                 LogForm.Text = "Export to GSA - Log: " & MainForm.m_sLogFileName
                 Try
                     LogForm.ShowDialog()
@@ -49,8 +49,10 @@ Public Class ExportToGsa
                     message = ex.Message & ". " & LogForm.Text & " - failed."
                     Return Result.Failed
                 End Try
+                End Using
 
             End If
+            End Using
 
             trans.Commit()
         End Using
