@@ -301,7 +301,7 @@ Public Class SymbolSection
 		GsaDesc = InParam.GsaDesc
 		sync = InParam.sync
 		SymbolName = InParam.SymbolName
-		FamilyName = InParam.SymbolName
+		FamilyName = InParam.FamilyName
 		uid = InParam.uid
 		RvtMatID = InParam.RvtMatID
 		Usage = InParam.Usage
