@@ -45,12 +45,17 @@ Public Class ImportFromGsa
                     createForm.CloseGsa()
                     Return Autodesk.Revit.UI.Result.Cancelled
                 End If
-                Dim log As ImportFromGsaLogForm = New ImportFromGsaLogForm(m_revitObj, createForm)
-                log.ShowDialog()
+                Using log As ImportFromGsaLogForm = New ImportFromGsaLogForm(m_revitObj, createForm)
+                    log.ShowDialog()
+                End Using
             Catch ex As Exception
-                ' After a failure the GSA file is closed, but control still reaches the commit
-                ' below.
+                ' After a failure the GSA file is closed and the transaction is discarded without
+                ' a commit.
                 createForm.CloseGsa()
+                message = ex.Message
+                Return Autodesk.Revit.UI.Result.Failed
+            Finally
+                createForm.Dispose()
             End Try
 
             trans.Commit()
