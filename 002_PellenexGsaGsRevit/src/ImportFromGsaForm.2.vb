@@ -246,7 +246,7 @@ Partial Public Class ImportFromGsaForm
     Private Function UpdateMappingDB() As Boolean
         Try
             ' Rows with an empty cell are removed before saving so they are never written to the
-            ' mapping database. Any failure here returns False without telling the user.
+            ' mapping database. Any failure here is reported to the user and returns False.
             RemoveRowWithEmptyColumn()
             ' Only the database save depends on a mapping path. The high-level mapping is saved
             ' either way.
@@ -256,6 +256,7 @@ Partial Public Class ImportFromGsaForm
             End If
             RevitUtil.SaveHighLevelMapping(m_revitObj, Me.grdHighLevelMapping)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Update mappings", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
         End Try
         Return True
@@ -737,6 +738,7 @@ Private Sub ComboBox_DropDown(ByVal sender As Object, ByVal e As EventArgs)
             newDropDownWidth = newWidth
         End If
     Next
+    g.Dispose()
     senderComboBox.DropDownWidth = newDropDownWidth
     ' The typeName column also keeps the widened width, so later cells open at the same size.
     typeName.DropDownWidth = newDropDownWidth
