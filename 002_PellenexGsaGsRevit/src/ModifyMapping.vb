@@ -25,7 +25,7 @@ Public Class ModifyMapping
         ' Only column 3 is checked, and an empty entry is accepted as is. Column 2 holds the
         ' topology, which decides the rule.
         If e.ColumnIndex = 3 AndAlso Not String.IsNullOrEmpty(e.FormattedValue.ToString()) Then
-            Dim topo As String = dgupdateSectionInfo.Rows(e.RowIndex).Cells(2).Value.ToString().ToLower()
+            Dim topo As String = Convert.ToString(dgupdateSectionInfo.Rows(e.RowIndex).Cells(2).Value).ToLower()
             If topo.Equals("wall") OrElse topo.Equals("slab") Then
                 'panel
                 Dim x As Decimal
@@ -44,6 +44,7 @@ Public Class ModifyMapping
                 ' Every other topology must be a description the GSA helper accepts. Otherwise the
                 ' row shows an error and focus stays in the cell.
                 Dim isvalid = _gsaObj.IsDescValid(e.FormattedValue.ToString())
+                dgupdateSectionInfo.Rows(e.RowIndex).ErrorText = ""
                 If Not isvalid Then
                     dgupdateSectionInfo.Rows(e.RowIndex).ErrorText = "GSA section description is not valid"
                     e.Cancel = True
@@ -82,7 +83,7 @@ Public Class ModifyMapping
                 dgupdateSectionInfo.Rows(item - 1).Cells(4).Style.BackColor = Color.Gray
             Next
         End If
-        dgupdateSectionInfo.Columns(2).ReadOnly = False
+        dgupdateSectionInfo.Columns(2).ReadOnly = True
     End Sub
 
     Private Sub txt2dstarting_TextChanged(sender As Object, e As EventArgs) Handles txt2dstarting.TextChanged
