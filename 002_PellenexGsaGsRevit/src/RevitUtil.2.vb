@@ -70,7 +70,7 @@ Partial Public Class RevitUtil
               ' Incremented before use so the first number goes to gsaTokens(1); gsaTokens(0) is
               ' the prefix text.
               indx += 1
-              If Not Double.TryParse(tmp, d) Then Return ""
+              If Not Double.TryParse(tmp, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, d) Then Return ""
               Dim gsaToken As String = gsaTokens(indx)
               ' A repeated token keeps its first value.
               If Not gsaValues.ContainsKey(gsaToken) Then gsaValues.Add(gsaToken, d)
@@ -107,9 +107,9 @@ Partial Public Class RevitUtil
             If (Double.TryParse(tmp, d)) Then
               Dim revitToken As String = revitTokens(indx) 'this is token in r-format, e.g. b
               ' A Revit token with no GSA value, or more numbers than Revit tokens, throws here
-              ' and the Catch below turns that into an empty result. ToString uses the current
+              ' and the Catch below turns that into an empty result. ToString uses the invariant
               ' culture.
-              descriptor += gsaValues(revitToken).ToString + oneChar 'this is number for given token
+              descriptor += gsaValues(revitToken).ToString(System.Globalization.CultureInfo.InvariantCulture) + oneChar 'this is number for given token
             Else
               Return ""
             End If
@@ -152,8 +152,9 @@ Partial Public Class RevitUtil
   Public Shared Function IsHorizontalFace(face As Face) As Boolean
     Dim points As List(Of XYZ) = GetPoints(face)
 
-    ' Only the first four mesh vertices are compared, with a 0.01 tolerance; a mesh with fewer
-    ' than four vertices throws.
+    ' Only the first four mesh vertices are compared, with a 0.01 tolerance; a mesh with three
+    ' vertices compares those three.
+    If points.Count < 4 Then Return IsEqual(points(0).Z, points(1).Z, 0.01) AndAlso IsEqual(points(1).Z, points(2).Z, 0.01) AndAlso IsEqual(points(2).Z, points(0).Z, 0.01)
     Return IsEqual(points(0).Z, points(1).Z, 0.01) AndAlso IsEqual(points(1).Z, points(2).Z, 0.01) AndAlso IsEqual(points(2).Z, points(3).Z, 0.01) AndAlso IsEqual(points(3).Z, points(0).Z, 0.01)
   End Function
 
@@ -227,8 +228,10 @@ Partial Public Class RevitUtil
   End Function
 
   Private Shared Function GetAnalyticalBoundary(polygons As List(Of List(Of XYZ)), solid As Solid) As Boolean
-    ' Every face is cast to PlanarFace, so a solid with a curved face throws here.
-    For Each face As PlanarFace In solid.Faces
+    ' Faces that are not planar are skipped.
+    For Each solidFace As Face In solid.Faces
+      Dim face As PlanarFace = TryCast(solidFace, PlanarFace)
+      If face Is Nothing Then Continue For
 
       For Each edgeArray As EdgeArray In face.EdgeLoops
         Dim vertices As New List(Of XYZ)
@@ -375,7 +378,7 @@ Partial Public Class RevitUtil
     Try
       Dim strConnString As String = "data source= " + gsObj.MappingPath()
       Dim dsInMemData As DataSet = New DataSet
-      Dim sqliteconnection = New Data.SQLite.SQLiteConnection(strConnString)
+      Using sqliteconnection = New Data.SQLite.SQLiteConnection(strConnString)
       sqliteconnection.Open()
       Dim sqliteAdapter As Data.SQLite.SQLiteDataAdapter = Nothing
       ' Column usage reads GsRvt_Columns; every other usage reads GsRvt_Framing.
@@ -387,6 +390,7 @@ Partial Public Class RevitUtil
       sqliteAdapter.SelectCommand.Parameters.AddWithValue("@description", cName.ToString)
       sqliteAdapter.Fill(dsInMemData)
       sqliteconnection.Close()
+      End Using
       If dsInMemData.Tables(0).Rows.Count > 0 Then
         bFamilyFound = True
         ' Only the first matching row is used; item 0 is the family, item 1 the type name.
