@@ -66,7 +66,7 @@ Partial Public Class RevitUtil
     End Function
 
     ''' <summary>
-    ''' The components are of the unit direction, so the 0.0001 threshold does not depend on
+    ''' The components are of the unit direction, so the tol threshold does not depend on
     ''' line length. Coincident points give 0/0 = NaN, every comparison is False, and the result
     ''' is False.
     ''' </summary>
@@ -75,7 +75,7 @@ Partial Public Class RevitUtil
         Dim X_comp As Double = Math.Abs(Vector.X / Math.Sqrt(Vector.X ^ 2 + Vector.Y ^ 2 + Vector.Z ^ 2))
         Dim Y_comp As Double = Math.Abs(Vector.Y / Math.Sqrt(Vector.X ^ 2 + Vector.Y ^ 2 + Vector.Z ^ 2))
         Dim Z_comp As Double = Math.Abs(Vector.Z / Math.Sqrt(Vector.X ^ 2 + Vector.Y ^ 2 + Vector.Z ^ 2))
-        If X_comp > 0.0001 OrElse Y_comp > 0.0001 OrElse Z_comp > 0.0001 Then
+        If Z_comp > tol AndAlso (X_comp > tol OrElse Y_comp > tol) Then
             Return True
         Else
             Return False
@@ -113,7 +113,7 @@ Partial Public Class RevitUtil
         ' quadrant. Example: (0,-1) gives asin(1) = π/2, then π + π/2 = 3π/2.
         If uvDirection.U >= 0 And uvDirection.V >= 0 Then
             angle = angle
-        ElseIf uvDirection.U < 0 And uvDirection.V > 0 Then
+        ElseIf uvDirection.U < 0 And uvDirection.V >= 0 Then
             angle = Math.PI - angle
         ElseIf uvDirection.U <= 0 And uvDirection.V < 0 Then
             angle = Math.PI + angle
@@ -166,6 +166,7 @@ Partial Public Class RevitUtil
         Dim ArcX As Double = X_center + radius * System.Math.Cos(ArcValue)
         Dim ArcY As Double = Y_center + radius * System.Math.Sin(ArcValue)
         Dim ArcPoint As New Autodesk.Revit.DB.XYZ(ArcX, ArcY, 0)
+        ArcPoint *= gsaObj.m_cfactor
         Try
             Dim oArc As Arc = Arc.Create(StartPoint, EndPoint, ArcPoint)
             Return Grid.Create(revitObj.ActiveUIDocument.Document, oArc)
