@@ -407,22 +407,25 @@ Partial Public Class RevitUtil
                         For Each pt In ListPt
                             If iCurveNo > 0 Then
                                 curveminz = Math.Min(curveminz, pt.Z)
+                                curvemaxtop = Math.Max(curvemaxtop, pt.Z)
                             Else
                                 curveminz = pt.Z
                                 curvemaxtop = pt.Z
                             End If
+                            iCurveNo += 1
                         Next
                     ElseIf TypeOf cv Is Autodesk.Revit.DB.Line Then
                         Dim oline As Autodesk.Revit.DB.Line = CType(cv, Autodesk.Revit.DB.Line)
                         If iCurveNo > 0 Then
                             curveminz = Math.Min(curveminz, oline.GetEndPoint(0).Z)
                             curveminz = Math.Min(curveminz, oline.GetEndPoint(1).Z)
-                            curvemaxtop = Math.Min(curvemaxtop, oline.GetEndPoint(0).Z)
-                            curvemaxtop = Math.Min(curvemaxtop, oline.GetEndPoint(1).Z)
+                            curvemaxtop = Math.Max(curvemaxtop, oline.GetEndPoint(0).Z)
+                            curvemaxtop = Math.Max(curvemaxtop, oline.GetEndPoint(1).Z)
                         Else
                             curveminz = Math.Min(oline.GetEndPoint(0).Z, oline.GetEndPoint(1).Z)
                             curvemaxtop = Math.Max(oline.GetEndPoint(0).Z, oline.GetEndPoint(1).Z)
                         End If
+                        iCurveNo += 1
                     End If
                 Next
                 If clist.Count >= 3 Then
@@ -439,7 +442,7 @@ Partial Public Class RevitUtil
                         prm = newwall.Parameter(BuiltInParameter.WALL_BASE_OFFSET)
                         If Not prm Is Nothing Then prm.Set(base)
                         prm = newwall.Parameter(BuiltInParameter.WALL_HEIGHT_TYPE)
-                        If Not prm Is Nothing Then prm.Set(nearLevel.Id)
+                        If Not prm Is Nothing Then prm.Set(ElementId.InvalidElementId)
                         prm = newwall.Parameter(BuiltInParameter.WALL_USER_HEIGHT_PARAM)
                         If Not prm Is Nothing Then prm.Set(height)
                         walls.Add(newwall)
