@@ -57,8 +57,8 @@ Partial Public Class RevitUtil
         Dim elevation As Double = lowest_z
         floorLevel = GetNearestLevel(elevation, m_revitObj.ActiveUIDocument.Document, m_mapLevels)
 
-        ' One failure here ends the remaining floors and all openings. The floors created so
-        ' far are still returned.
+        ' One failure here ends the remaining floors and all openings. The error is passed
+        ' on to the caller.
         Try
             For Each CAL As List(Of CurveArray) In Regioncurves
                 For Each CA As CurveArray In CAL
@@ -81,7 +81,7 @@ Partial Public Class RevitUtil
                 Next
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return listFloors
