@@ -115,7 +115,7 @@ Partial Public Class RevitUtil
 
     Dim szPram As Parameter = family.Parameter(GetUIDFromParameter(pEnum))
     If (szPram IsNot Nothing) Then
-      szPram.Set(value.ToString())
+      Return szPram.Set(value.ToString())
     End If
 
   End Function
@@ -389,7 +389,7 @@ Partial Public Class RevitUtil
           sPrm.Set(symsec.GsaSecNum.ToString())
         End If
 
-        sPrm = eFlo.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_UniqueID_W)) 'Floor
+        sPrm = eFlo.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_UniqueID_S)) 'Floor
         If (sPrm IsNot Nothing) Then
           sPrm.Set(symsec.uid)
         End If
@@ -423,7 +423,7 @@ Partial Public Class RevitUtil
     ElseIf (TypeOf e Is Autodesk.Revit.DB.Floor) Then
 
       Dim eFlo As Floor = e
-      sPrm = eFlo.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_UniqueID_F))
+      sPrm = eFlo.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_UniqueID_S))
 
     End If
 
@@ -500,20 +500,20 @@ Partial Public Class RevitUtil
       Dim eFai As FamilyInstance = e
 
       If (IsFraming(eFai)) Then
-        sPrm = e.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Name_F)) 'Beam or Brace
+        sPrm = e.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Ref_F)) 'Beam or Brace
       Else
-        sPrm = e.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Name_C)) 'Column
+        sPrm = e.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Ref_C)) 'Column
       End If
 
     ElseIf (TypeOf (e) Is Wall) Then
 
       Dim eWal As Wall = e
-      sPrm = eWal.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Name_W))
+      sPrm = eWal.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Ref_W))
 
     ElseIf (TypeOf (e) Is Floor) Then
 
       Dim eFlo As Floor = e
-      sPrm = eFlo.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Name_S))
+      sPrm = eFlo.Parameter(RevitUtil.GetUIDFromParameter(GSAParameter.GSA_Section_Ref_S))
 
     End If
 
