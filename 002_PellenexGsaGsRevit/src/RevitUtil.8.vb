@@ -335,7 +335,7 @@ Partial Public Class RevitUtil
               CurrColIndex = 0
               CurrColDefNameCount = 0
 
-              If CurrColDefNameCount > 0 Then
+              If FirstRowRead.Equals(False) Then
                 If bHighLevel Then
                   If gsaFormatColumnFound OrElse (revitFormatColumnFound) Then
                     'pass check
@@ -399,7 +399,7 @@ Partial Public Class RevitUtil
                 End If
 
                 ' Records are read only after all header flags are set. A file without the
-                ' expected headers therefore imports nothing and still returns True.
+                ' expected headers therefore imports nothing and is rejected at its second row.
                 If gsaFormatColumnFound.Equals(True) AndAlso revitFormatColumnFound.Equals(True) AndAlso (revitFamilyFormatColumnFound.Equals(True)) Then
                   If FirstRowRead.Equals(False) Then
                     ' CurrColDefNameCount counts the fields of this data row, so it equals the
@@ -527,8 +527,8 @@ Partial Public Class RevitUtil
   Public Shared Function PasteClipboard(ByRef grdFraming As DataGridView, ByRef dtable As DataTable) As Boolean
     Try
       Dim rowsInClipBoard() As String
-      ' Lines are split on LF only, so in CRLF text each line keeps its CR on its last field.
-      rowsInClipBoard = System.Windows.Forms.Clipboard.GetText().Split(ControlChars.Lf)
+      ' CRLF line breaks are turned into LF before the text is split on LF.
+      rowsInClipBoard = System.Windows.Forms.Clipboard.GetText().Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
       '
       'This section process the Clipboard Rows
       '
