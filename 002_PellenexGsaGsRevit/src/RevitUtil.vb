@@ -350,7 +350,7 @@ Partial Public Class RevitUtil
       gsa_mappings_field2 = oSchema.GetField("gsa_mappings_field")
       gsa_mappings_field = oEntity.Get(Of IList(Of String))(gsa_mappings_field2)
     Catch ex As Exception
-
+      Return False
     End Try
 
     If gsa_mappings_field IsNot Nothing Then
