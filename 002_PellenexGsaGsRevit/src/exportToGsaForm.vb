@@ -188,7 +188,7 @@ Public Class ExportToGsaForm
 
         ' do some validation on the GSA file name
         Dim fullFilename As String = Me.gsaFilenameTextBox.Text
-        Dim path As String = System.IO.Path.GetDirectoryName(fullFilename)
+        Dim path As String = If(String.IsNullOrEmpty(fullFilename), "", System.IO.Path.GetDirectoryName(fullFilename))
 
         ' A bare file name, such as one built from an unsaved document's title, has an empty
         ' directory part and is rejected here until a full path is chosen.
