@@ -30,6 +30,7 @@ internal class DataApiHandle : IDisposable
       // Delete assumes the pointer came from native new; a pointer from any other allocator must
       // not be attached.
       NativeMethods.delete((void*)ptr, 48UL);
+      _ptr = null;
     }
     GC.KeepAlive(this);
   }
