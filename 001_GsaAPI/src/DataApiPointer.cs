@@ -27,6 +27,7 @@ internal unsafe class DataApiPointer : IDisposable
     {
       Pellenex.DataApi.Destroy(ptr);
       NativeHeap.Delete(ptr, 48);
+      _ptr = null;
     }
     GC.KeepAlive(this);
   }
