@@ -27,6 +27,10 @@ namespace GsaAPI
 				this.DestroyNative();
 			}
 		}
+		~FrpMaterialNativeWrapper()
+		{
+			this.Dispose(false);
+		}
 		public void Dispose()
 		{
 			this.Dispose(true);
