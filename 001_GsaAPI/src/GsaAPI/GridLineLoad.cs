@@ -230,10 +230,10 @@ namespace GsaAPI
             {
                 PolyLineType polyLineReference = PolyLineType.POLYLINE_REFERENCE;
                 PolyLineType explicitPolyline;
-                // A polyline-reference shape reports EXPLICIT_POLYLINE and every other shape
-                // reports POLYLINE_REFERENCE; the setter uses the same inverted mapping, so a
+                // A polyline-reference shape reports POLYLINE_REFERENCE and every other shape
+                // reports EXPLICIT_POLYLINE; the setter uses the same mapping, so a
                 // value read back after setting matches what was set.
-                if (this.Wrapped()->GetShape() != CGridLineLoad.Shape.kPolyLineRef)
+                if (this.Wrapped()->GetShape() == CGridLineLoad.Shape.kPolyLineRef)
                 {
                     explicitPolyline = polyLineReference;
                 }
@@ -249,9 +249,9 @@ namespace GsaAPI
             {
                 CGridLineLoad.Shape kPolyline = CGridLineLoad.Shape.kPolyline;
                 CGridLineLoad.Shape shape;
-                // EXPLICIT_POLYLINE is stored as the polyline-reference shape and anything else as
+                // POLYLINE_REFERENCE is stored as the polyline-reference shape and anything else as
                 // the plain polyline shape.
-                if (value != PolyLineType.EXPLICIT_POLYLINE)
+                if (value != PolyLineType.POLYLINE_REFERENCE)
                 {
                     shape = kPolyline;
                 }
