@@ -554,6 +554,7 @@ namespace GsaAPI {
                 Pellenex.Data.LoadPanel* wrapped = Wrapped();
                 uint colour = Convert.ColourRGBToCOLORREF(value);
                 GSA_API.GSA_API_NativeMethods.NamedEntity_setColour((Pellenex.NamedEntity*)wrapped, colour);
+                System.GC.KeepAlive(this);
             }
         }
         /// <summary>
