@@ -1,8 +1,8 @@
 /*
  * Wraps a native member for .NET callers: NativeMember holds the native pointer and, when no owner
- * was given, frees it on Dispose, while Member exposes its fields through Module1 accessors. Most
- * setters call CheckEditability before they write, but the AutomaticOffset and EffectiveLength
- * setters write without it. Every accessor ends with GC.KeepAlive(this), so the wrapper stays
+ * was given, frees it on Dispose, while Member exposes its fields through Module1 accessors. The
+ * setters call CheckEditability before they write.
+ * Every accessor ends with GC.KeepAlive(this), so the wrapper stays
  * reachable while native code uses its pointer. The AutomaticOffset and EffectiveLength getters
  * return wrappers that point back into this member's native data, with this member as owner.
  */
@@ -256,6 +256,11 @@ namespace GsaAPI
 			}
 			set
 			{
+				if ((global::System.Object)this != null)
+				{
+					CheckEditability();
+				}
+
 				// End1 goes to entry 0 and End2 to entry 1 of the member's offset, and the
 				// Internal flag is stored on the member itself.
 				global::Pellenex.Data.COffset* ptr = global::Module1.eeg(Wrapped());
@@ -434,6 +439,11 @@ namespace GsaAPI
 			}
 			set
 			{
+				if ((global::System.Object)this != null)
+				{
+					CheckEditability();
+				}
+
 				// Copies both end restraints (entries 0 and 1), the internal restraint and the
 				// three doubles from the value's native object into this member before the option
 				// is set; a null value throws at value.Wrapped().
