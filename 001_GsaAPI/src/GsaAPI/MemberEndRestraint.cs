@@ -259,8 +259,9 @@ namespace GsaAPI
       {
         throw new ArgumentException(string.Concat("Invalid restraint. Change the BottomFlangeLateralRestraint from ", this._bottomFlangeLateralRestraint, " to ", _translationalRestraint));
       }
-      // The local is not reset after the bottom flange check, so a Full from there carries into
+      // The local is reset after the bottom flange check, so only the minor axis bit decides
       // this comparison.
+      _translationalRestraint = TranslationalRestraint.None;
       if (Module1.dtp(Wrapped(), 1048576, false))
       {
         _translationalRestraint = TranslationalRestraint.Full;
