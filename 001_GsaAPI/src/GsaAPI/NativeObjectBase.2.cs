@@ -37,6 +37,11 @@ namespace GsaAPI
         {
             this.DestroyNative();
         }
+
+        ~NativeObjectBase()
+        {
+            this.FinalizeNative();
+        }
         /// <summary>
         /// Both branches free the same way, so disposal and finalization take the same path.
         /// </summary>
