@@ -4,8 +4,8 @@
  * notation, and the value below which numbers show as zero. The public constructor sets the type,
  * a limiting value of 1e-12, and one precision field chosen by the type. Instances returned by
  * OutputSpecification.NumericFormat wrap the pointer that COpView_num_format returns, with the
- * specification as owner. The format and precision setters check editability only when the owner
- * is a SidAblility, and the limiting-value setter writes without any check.
+ * specification as owner. The format, precision and limiting-value setters check editability only
+ * when the owner is a SidAblility.
  */
 using System;
 
@@ -248,7 +248,12 @@ namespace GsaAPI
 			}
 			set
 			{
-				// This setter writes the limit without consulting the owner's editability.
+				// Check that the owner is not null
+				if (this.Owner() is SidAblility)
+				{
+					SidAblility checkEditable = (SidAblility)Owner();
+					checkEditable.CheckEditability();
+				}
 				Pellenex.Data.ExportWrapper.CNumFormat_set_limiting_val(this.Wrapped(), value);
 				GC.KeepAlive(this);
 			}
