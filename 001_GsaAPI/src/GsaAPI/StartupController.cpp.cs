@@ -11,6 +11,8 @@ namespace GsaAPI
     /// </summary>
     private static int m_ReferencesCount = 0;
 
+    private bool m_controllersReleased = false;
+
     private static unsafe HINSTANCE__* m_assemblyModule;
     private static unsafe Pellenex.GwDat.CStartupController* m_gwdatStartupController;
     private static unsafe Pellenex.GsaAnalysisManager.CStartupController* m_gsaanalysismanagerStartupController;
@@ -28,6 +30,11 @@ namespace GsaAPI
 
     private unsafe void ReleaseControllers()
     {
+      if (m_controllersReleased)
+      {
+        return;
+      }
+      m_controllersReleased = true;
       m_ReferencesCount = m_ReferencesCount - 1;
       if (m_ReferencesCount == 0)
       {
@@ -49,8 +56,8 @@ namespace GsaAPI
     }
 
     /// <summary>
-    /// Both branches end in ReleaseControllers, so every call decrements the shared count once,
-    /// including a repeated Dispose.
+    /// Both branches end in ReleaseControllers, which decrements the shared count at most once per
+    /// instance, so a repeated Dispose has no further effect.
     /// </summary>
     [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions()]
     protected void Dispose([System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.U1)] bool disposing)
