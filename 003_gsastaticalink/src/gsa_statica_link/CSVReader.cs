@@ -378,7 +378,13 @@ namespace gsa_statica_link
                 {
 
                     // Short rows are padded with empty strings up to the header width; a row
-                    // ending in a comma gets no empty final field from the parser itself.
+                    // ending in a comma gets an empty final field from the parser itself.
+                    if (state == ParseStateEnum.UnquotedText && fieldCount > 0)
+                    {
+                        fieldCount++;
+                        fieldValues.Add(string.Empty);
+                    }
+
                     if (this.Header != null && fieldValues !=null && fieldValues.Count < this.Header.Count)
                     {
                         for (int i = fieldValues.Count + 1; i <= this.Header.Count; i++)
