@@ -1,5 +1,6 @@
 using Interop.Gsa_10_3;
 using System;
+using System.Globalization;
 
 namespace gsa_statica_link
 {
@@ -56,10 +57,10 @@ namespace gsa_statica_link
                 throw new GSAStaticaException("Unrecognized format. Type mismatch when processing material properties." );
             }
 
-            retVal.Eh = System.Convert.ToDouble(matSteelFields[fieldCount]);
-            retVal.Eps_p = Convert.ToDouble(matSteelFields[fieldCount - 1]);
-            retVal.Fu = Convert.ToDouble(matSteelFields[fieldCount - 2]);
-            retVal.Fy = Convert.ToDouble(matSteelFields[fieldCount - 3]);
+            retVal.Eh = System.Convert.ToDouble(matSteelFields[fieldCount], CultureInfo.InvariantCulture);
+            retVal.Eps_p = Convert.ToDouble(matSteelFields[fieldCount - 1], CultureInfo.InvariantCulture);
+            retVal.Fu = Convert.ToDouble(matSteelFields[fieldCount - 2], CultureInfo.InvariantCulture);
+            retVal.Fy = Convert.ToDouble(matSteelFields[fieldCount - 3], CultureInfo.InvariantCulture);
 
             // basic mat properties
             basicMatDefinition = new GWAMat();
@@ -75,22 +76,22 @@ namespace gsa_statica_link
             // Quotes are stripped from the name because Split leaves them in place.
             basicMatDefinition.Name = matSteelFields[matPropStartIndex].Replace("\"","");
             matPropStartIndex++;
-            basicMatDefinition.E = Convert.ToDouble(matSteelFields[matPropStartIndex]);
+            basicMatDefinition.E = Convert.ToDouble(matSteelFields[matPropStartIndex], CultureInfo.InvariantCulture);
 
             matPropStartIndex++;
-            basicMatDefinition.F = Convert.ToDouble(matSteelFields[matPropStartIndex]);
+            basicMatDefinition.F = Convert.ToDouble(matSteelFields[matPropStartIndex], CultureInfo.InvariantCulture);
 
             matPropStartIndex++;
-            basicMatDefinition.Nu = Convert.ToDouble(matSteelFields[matPropStartIndex]);
+            basicMatDefinition.Nu = Convert.ToDouble(matSteelFields[matPropStartIndex], CultureInfo.InvariantCulture);
 
             matPropStartIndex++;
-            basicMatDefinition.G = Convert.ToDouble(matSteelFields[matPropStartIndex]);
+            basicMatDefinition.G = Convert.ToDouble(matSteelFields[matPropStartIndex], CultureInfo.InvariantCulture);
 
             matPropStartIndex++;
-            basicMatDefinition.Rho = Convert.ToDouble(matSteelFields[matPropStartIndex]);
+            basicMatDefinition.Rho = Convert.ToDouble(matSteelFields[matPropStartIndex], CultureInfo.InvariantCulture);
 
             matPropStartIndex++;
-            basicMatDefinition.Alpha = Convert.ToDouble(matSteelFields[matPropStartIndex]);
+            basicMatDefinition.Alpha = Convert.ToDouble(matSteelFields[matPropStartIndex], CultureInfo.InvariantCulture);
 
 
             return retVal;
@@ -99,9 +100,9 @@ namespace gsa_statica_link
 
         double GetYoungModulus(string[] fields, int matPropIndex)
         {
-            double eX = Convert.ToDouble(fields[matPropIndex]);
-            double eY = Convert.ToDouble(fields[matPropIndex + 1]);
-            double eZ = Convert.ToDouble(fields[matPropIndex + 2]);
+            double eX = Convert.ToDouble(fields[matPropIndex], CultureInfo.InvariantCulture);
+            double eY = Convert.ToDouble(fields[matPropIndex + 1], CultureInfo.InvariantCulture);
+            double eZ = Convert.ToDouble(fields[matPropIndex + 2], CultureInfo.InvariantCulture);
 
             // Takes the smallest of three consecutive moduli, for example 200, 210 and 205 gives
             // 200.
