@@ -1,6 +1,7 @@
 using Interop.Gsa_10_3;
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Windows.Media.Media3D;
 
 namespace gsa_statica_link
@@ -88,7 +89,7 @@ namespace gsa_statica_link
             {
                 // The enum values act as offsets from offsetIndexFrom, so they must follow the
                 // record's field order.
-                if (double.TryParse(recoredFields[offsetIndexFrom + (int)prop], out nodeOffsetValue))
+                if (double.TryParse(recoredFields[offsetIndexFrom + (int)prop], NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out nodeOffsetValue))
                 {
                     switch (prop)
                     {
