@@ -55,6 +55,11 @@ namespace GsaAPI
 
         }
 
+        ~ElementNativeWrapper()
+        {
+            this.Dispose(false);
+        }
+
         public void Dispose()
         {
             this.Dispose(true);

@@ -28,6 +28,11 @@ namespace GsaAPI
             }
         }
 
+        ~FabricNativeWrapper()
+        {
+            this.Dispose(false);
+        }
+
         public void Dispose()
         {
             this.Dispose(true);

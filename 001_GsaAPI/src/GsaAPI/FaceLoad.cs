@@ -43,6 +43,11 @@ namespace GsaAPI
 			ReleaseWrapped();
 		}
 
+		~NativeFaceLoad()
+		{
+			Dispose(false);
+		}
+
 		public void Dispose()
 		{
 			Dispose(true);

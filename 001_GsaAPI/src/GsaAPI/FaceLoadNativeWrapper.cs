@@ -29,6 +29,11 @@ namespace GsaAPI
 
         }
 
+        ~FaceLoadNativeWrapper()
+        {
+            this.Dispose(false);
+        }
+
         public void Dispose()
         {
             this.Dispose(true);

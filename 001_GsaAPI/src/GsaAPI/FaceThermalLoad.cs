@@ -42,6 +42,11 @@ namespace GsaAPI
 			ReleaseWrapped();
 		}
 
+		~NativeFaceThermalLoad()
+		{
+			Dispose(false);
+		}
+
 		public void Dispose()
 		{
 			Dispose(true);

@@ -45,6 +45,11 @@ namespace GsaAPI
 			ReleaseWrapped();
 		}
 
+		~NativeMember()
+		{
+			Dispose(false);
+		}
+
 		public void Dispose()
 		{
 			Dispose(true);

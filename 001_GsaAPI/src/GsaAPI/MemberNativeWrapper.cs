@@ -54,6 +54,11 @@ namespace GsaAPI
 
         }
 
+        ~MemberNativeWrapper()
+        {
+            this.Dispose(false);
+        }
+
         public void Dispose()
         {
             this.Dispose(true);

@@ -29,6 +29,9 @@ namespace GsaAPI
             }
             
         }
+        ~NativeUnitWrapper() {
+            this.Dispose(false);
+        }
         public void Dispose() {
             this.Dispose(true);
             System.GC.SuppressFinalize(this);
