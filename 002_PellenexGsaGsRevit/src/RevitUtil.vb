@@ -421,7 +421,7 @@ Partial Public Class RevitUtil
         strVal += c
       ElseIf bValueStarted Then
         dValue = 0.0
-        If Double.TryParse(strVal, dValue) Then
+        If Double.TryParse(strVal, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, dValue) Then
           lstValues.Add(dValue)
         End If
         bValueStarted = False
@@ -448,12 +448,12 @@ Partial Public Class RevitUtil
         Else
           If bValueStarted Then
             dValue = 0.0
-            If Double.TryParse(strVal, dValue) Then
+            If Double.TryParse(strVal, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, dValue) Then
               ' Math.Round rounds halves to even. With a factor of 10, "STD R 30.55 10" becomes
               ' "STD R 306 100". A run that fails to parse, such as "1.2.3", is written as "0".
               dValue = Math.Round(dValue * DisplacementUnitFactor)
             End If
-            newValues.Add(dValue.ToString)
+            newValues.Add(dValue.ToString(System.Globalization.CultureInfo.InvariantCulture))
             strVal = ""
             bValueStarted = False
           End If
@@ -516,7 +516,7 @@ Partial Public Class RevitUtil
         Else
           If bValueStarted Then
             indxCount = indxCount + 1
-            If Not Double.TryParse(strVal, dvalue) Then
+            If Not Double.TryParse(strVal, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, dvalue) Then
               Return ""
             Else
               ' Too many numbers or a repeated token name throws here, and the catch then
