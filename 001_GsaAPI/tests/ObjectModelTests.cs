@@ -137,6 +137,15 @@ public class ObjectModelTests
     Assert.Throws<ArgumentException>(() => new EndReleaseEntry(-1.0));
     Assert.Equal(0.0, new EndReleaseEntry(0.0).stiffness);
   }
+
+  [Fact]
+  public void AMemberEndRestrainedAtTheBottomFlangeAloneIsValid()
+  {
+    var end = new MemberEndRestraint(RotationalRestraint.None, RotationalRestraint.None, RotationalRestraint.None, RotationalRestraint.None,
+      TorsionalRestraint.None, TranslationalRestraint.None, TranslationalRestraint.Full, TranslationalRestraint.None, TranslationalRestraint.None);
+    Assert.Equal(TranslationalRestraint.Full, end.BottomFlangeLateralRestraint);
+    Assert.Equal(TranslationalRestraint.None, end.MinorAxisTranslationalRestraint);
+  }
 }
 
 public class SelectionTypeMappingTests

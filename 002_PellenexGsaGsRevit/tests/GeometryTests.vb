@@ -29,4 +29,11 @@ Public Class GeometryTests
         Assert.Empty(result(wall))
     End Sub
 
+    <Fact>
+    Public Sub AGridAlongNegativeXPointsAtPi()
+        Dim angle As Double
+        Assert.Equal(3.0, RevitUtil.VectorRTheta(New XYZ(3, 0, 0), New XYZ(0, 0, 0), angle))
+        Assert.Equal(Math.PI, angle)
+    End Sub
+
 End Class

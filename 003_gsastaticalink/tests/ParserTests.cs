@@ -28,6 +28,24 @@ public class MaterialTests
     }
 
     [Fact]
+    public void NumbersAreReadWithADotDecimalUnderACommaCulture()
+    {
+        var culture = System.Globalization.CultureInfo.CurrentCulture;
+        System.Globalization.CultureInfo.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+        try
+        {
+            var steel = (MatSteelEc2)Convert("S355", new List<string>());
+            Assert.Equal((2.05e11, 0.3), (steel.E, steel.Poisson));
+            var offsets = (Vector3D[])GWAElementOutputParser.GetProperties("EL.4,7,B,NO_RGB,BEAM,1,1,1,2,0,0,NO_RLS,0.1,0.2,0.3,0.4")[Constants.NodalOffsetPropertyName];
+            Assert.Equal((0.1, 0.2), (offsets[0].X, offsets[1].X));
+        }
+        finally
+        {
+            System.Globalization.CultureInfo.CurrentCulture = culture;
+        }
+    }
+
+    [Fact]
     public void UnknownOrShortGradesGiveZeroAndWarnings()
     {
         var warnings = new List<string>();
