@@ -185,9 +185,7 @@ internal static unsafe partial class Function {
   public static sbyte* Fsget_String_Buffer(global::ATL.AtlBlock8* a0) { return global::Native.Str((void*)a0, "Fsget_String_Buffer"); }
   public static void Fsdestroy_Prop2D(global::Pellenex.Data.CProp2D* a0) { }
   public static void Fsset_NamedEntity_Colour(global::Pellenex.NamedEntity* a0, uint a1) { global::Native.Set((void*)a0, "Colour", a1); }
-  public static double* Fsget_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0) { return (double*)global::Native.Ptr((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod"); }
   public static global::Pellenex.Data.PropertyType2d Fsget_Prop2D_Type(global::Pellenex.Data.CProp2D* a0) { return global::Native.Get<global::Pellenex.Data.PropertyType2d>((void*)a0, "Fsget_Prop2D_Type"); }
-  public static void Fsset_Prop2D_AdditionalOffsetZMod(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_AdditionalOffsetZMod", a1); }
   public static void Fsset_Prop2D_AxisProperty(global::Pellenex.Data.CProp2D* a0, int a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_AxisProperty", a1); }
   public static void Fsset_Prop2D_Type(global::Pellenex.Data.CProp2D* a0, global::Pellenex.Data.PropertyType2d a1) { global::Native.Set((void*)a0, "Fsget_Prop2D_Type", a1); }
   public static void Fsdestroy_Prop3D(global::Pellenex.Data.CProp3D* a0) { }
@@ -791,6 +789,8 @@ internal unsafe partial struct CPolyline {
 }
 namespace Pellenex.Data {
 internal unsafe partial struct CProp2D {
+  public static double* GetModMass(global::Pellenex.Data.CProp2D* a0) { return (double*)global::Native.Ptr((void*)a0, "ModMass"); }
+  public static void SetModMass(global::Pellenex.Data.CProp2D* a0, double a1) { global::Native.Set((void*)a0, "ModMass", a1); }
 }
 }
 namespace Pellenex.Data {

@@ -49,6 +49,7 @@ namespace GsaAPI
                 GC.KeepAlive(this);
                 return returnValue;
             }
+            set { CheckEditability(); Pellenex.CList.SetEntityType(Pellenex.Data.CLoadBase.GetList((Pellenex.Data.CLoadBase*)Wrapped()), Module1.bss(value)); GC.KeepAlive(this); }
         }
 
         public unsafe int Case
@@ -79,6 +80,7 @@ namespace GsaAPI
                 GC.KeepAlive(this);
                 return returnValue;
             }
+            set { CheckEditability(); Module1.dyq((Pellenex.Data.CFaceLoadBase*)Wrapped(), (Pellenex.Data.CFaceLoadBase.Load2D)value); GC.KeepAlive(this); }
         }
 
         public unsafe int AxisProperty

@@ -935,6 +935,7 @@ namespace GsaAPI {
                 System.GC.KeepAlive(this);
                 return result;
             }
+            set { CheckEditability(); Pellenex.CList.SetEntityType(Pellenex.Data.CLoadBase.GetList((Pellenex.Data.CLoadBase*)Wrapped()), Module1.bss(value)); System.GC.KeepAlive(this); }
         }
         /// <summary>
         /// Case
@@ -959,6 +960,7 @@ namespace GsaAPI {
                 System.GC.KeepAlive(this);
                 return (BeamLoadType)result;
             }
+            set { CheckEditability(); Pellenex.Data.CBeamLoad.SetLoadType(Wrapped(), (Pellenex.Data.CBeamLoad.LoadType)value); System.GC.KeepAlive(this); }
         }
         /// <summary>
         /// Axis Poperty reference
@@ -1157,6 +1159,7 @@ namespace GsaAPI {
                 System.GC.KeepAlive(this);
                 return result;
             }
+            set { CheckEditability(); Pellenex.CList.SetEntityType(Pellenex.Data.CLoadBase.GetList((Pellenex.Data.CLoadBase*)Wrapped()), Module1.bss(value)); System.GC.KeepAlive(this); }
         }
         /// <summary>
         /// Case

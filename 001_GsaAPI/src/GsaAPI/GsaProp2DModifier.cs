@@ -86,9 +86,9 @@ namespace GsaAPI
             {
                 unsafe
                 {
-                    // Despite its name, the native accessor is a pointer to the additional-mass
+                    // The native accessor is a pointer to the additional-mass
                     // modifier, and the value is dereferenced here.
-                    double result = *(Function.Fsget_Prop2D_AdditionalOffsetZMod(_prop2D.Wrapped()));
+                    double result = *(CProp2D.GetModMass(_prop2D.Wrapped()));
                     GC.KeepAlive(this);
                     return result;
                 }
@@ -97,7 +97,7 @@ namespace GsaAPI
             {
                 unsafe
                 {
-                    Function.Fsset_Prop2D_AdditionalOffsetZMod(_prop2D.Wrapped(), value);
+                    CProp2D.SetModMass(_prop2D.Wrapped(), value);
                     GC.KeepAlive(this);
                 }
             }

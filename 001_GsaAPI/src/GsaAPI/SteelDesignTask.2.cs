@@ -29,21 +29,21 @@ namespace GsaAPI
       // The objective cast relies on SteelDesignObjective matching CDesignTask.Objective value for
       // value.
       get { CDesignTask.Objective val = NativeMethods.Pellenex_ADestime_SteelDesignTask_PrimaryObjective_get(Wrapped()); GC.KeepAlive(this); return (SteelDesignObjective)val; }
-      set { NativeMethods.Pellenex_ADestime_SteelDesignTask_PrimaryObjective_set(Wrapped(), (CDesignTask.Objective)value); GC.KeepAlive(this); }
+      set { CheckEditability(); NativeMethods.Pellenex_ADestime_SteelDesignTask_PrimaryObjective_set(Wrapped(), (CDesignTask.Objective)value); GC.KeepAlive(this); }
     }
 
     ///<summary>The secondary objective of this design task</summary>
     public unsafe SteelDesignObjective SecondaryObjective
     {
       get { CDesignTask.Objective val = NativeMethods.Pellenex_ADestime_SteelDesignTask_SecondaryObjective_get(Wrapped()); GC.KeepAlive(this); return (SteelDesignObjective)val; }
-      set { NativeMethods.Pellenex_ADestime_SteelDesignTask_SecondaryObjective_set(Wrapped(), (CDesignTask.Objective)value); GC.KeepAlive(this); }
+      set { CheckEditability(); NativeMethods.Pellenex_ADestime_SteelDesignTask_SecondaryObjective_set(Wrapped(), (CDesignTask.Objective)value); GC.KeepAlive(this); }
     }
 
     ///<summary>Bool that indicates where sections from the same section pool must always have the same section size.</summary>
     public unsafe bool GroupSectionsByPool
     {
       get { bool val = NativeMethods.Pellenex_ADestime_SteelDesignTask_GroupSectionsByPool_get(Wrapped()); GC.KeepAlive(this); return val; }
-      set { NativeMethods.Pellenex_ADestime_SteelDesignTask_GroupSectionsByPool_set(Wrapped(), value); GC.KeepAlive(this); }
+      set { CheckEditability(); NativeMethods.Pellenex_ADestime_SteelDesignTask_GroupSectionsByPool_set(Wrapped(), value); GC.KeepAlive(this); }
     }
   }
 
