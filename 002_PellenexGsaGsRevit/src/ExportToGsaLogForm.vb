@@ -1980,7 +1980,7 @@ Public Class ExportToGsaLogForm
         For Each pt As XYZ In ptList
             ' Only X and Y go into the polyline, for example "(1.5,2) (3,2)". Z is taken from the
             ' last point for the level lookup.
-            sPolyLine &= " (" & pt.X.ToString & "," & pt.Y.ToString & ")"
+            sPolyLine &= " (" & pt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & pt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
             dZ = pt.Z
         Next
         sPolyLine = sPolyLine.Trim()
@@ -2053,13 +2053,13 @@ Public Class ExportToGsaLogForm
     End Function
     ''' <summary>
     ''' A line load is written as a two-point polyline with start and end values per axis, where
-    ''' dLoadY carries the end value. It uses the same AREAL_UDL load type as area loads.
+    ''' dLoadY carries the end value.
     ''' </summary>
     Private Function ExportPolyLine(ByVal cLineLoad As LineLoad) As Boolean
 
         Dim pt1 As XYZ = cLineLoad.StartPoint
         Dim pt2 As XYZ = cLineLoad.EndPoint
-        Dim iGridLoadType As GsaComUtil.GridLoadType = GsaComUtil.GridLoadType.AREAL_UDL
+        Dim iGridLoadType As GsaComUtil.GridLoadType = GsaComUtil.GridLoadType.LINE_LOAD
         Dim nAxis As Integer = 1
         pt1 = GetNodeInSI(pt1)
         pt2 = GetNodeInSI(pt2)
@@ -2069,7 +2069,7 @@ Public Class ExportToGsaLogForm
         ptList.Add(pt2)
         Dim dZ As Double = 0
         For Each pt As XYZ In ptList
-            sPolyLine &= " (" & pt.X.ToString & "," & pt.Y.ToString & ")"
+            sPolyLine &= " (" & pt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & pt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
             dZ = pt.Z
         Next
         sPolyLine = sPolyLine.Trim()
@@ -2151,8 +2151,8 @@ Public Class ExportToGsaLogForm
     End Function
 
     ''' <summary>
-    ''' A point load is written with an empty polyline argument and a second value of 0, on the grid
-    ''' surface of the nearest level's plane.
+    ''' A point load is written with its "x,y" as the polyline argument and a second value of 0, on
+    ''' the grid surface of the nearest level's plane.
     ''' </summary>
     Private Function ExportPointLoad(ByVal cPtLoad As PointLoad) As Boolean
 
@@ -2163,7 +2163,7 @@ Public Class ExportToGsaLogForm
         pt1 = GetNodeInSI(pt1)
         Dim sPolyLine As String = String.Empty
         Dim dZ As Double = pt1.Z
-        sPolyLine = pt1.X.ToString & "," & pt1.Y.ToString
+        sPolyLine = pt1.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & pt1.Y.ToString(System.Globalization.CultureInfo.InvariantCulture)
         sPolyLine = sPolyLine.Trim()
 
         Dim nlvl = NearestGrid(dZ)
@@ -2197,7 +2197,7 @@ Public Class ExportToGsaLogForm
             If gridLoadId > 0 Then
                 m_sModified &= gridLoadId.ToString + " "
             End If
-            m_gsaObj.SetGridAreaLoad(gridLoadId, cPtLoad.UniqueId, cPtLoad.Name, nGridSurface, "", sAxis, dLoad, 0, nAxis, bIsProjected, OrientTo, iGridLoadType)
+            m_gsaObj.SetGridAreaLoad(gridLoadId, cPtLoad.UniqueId, cPtLoad.Name, nGridSurface, sPolyLine, sAxis, dLoad, 0, nAxis, bIsProjected, OrientTo, iGridLoadType)
         End If
         If Math.Abs(dForceY1) > 0 Then
             sAxis = "Y"
@@ -2207,7 +2207,7 @@ Public Class ExportToGsaLogForm
             If gridLoadId > 0 Then
                 m_sModified &= gridLoadId.ToString + " "
             End If
-            m_gsaObj.SetGridAreaLoad(gridLoadId, cPtLoad.UniqueId, cPtLoad.Name, nGridSurface, "", sAxis, dLoad, 0, nAxis, bIsProjected, OrientTo, iGridLoadType)
+            m_gsaObj.SetGridAreaLoad(gridLoadId, cPtLoad.UniqueId, cPtLoad.Name, nGridSurface, sPolyLine, sAxis, dLoad, 0, nAxis, bIsProjected, OrientTo, iGridLoadType)
         End If
         If Math.Abs(dForceZ1) > 0 Then
             sAxis = "Z"
@@ -2217,7 +2217,7 @@ Public Class ExportToGsaLogForm
             If gridLoadId > 0 Then
                 m_sModified &= gridLoadId.ToString + " "
             End If
-            m_gsaObj.SetGridAreaLoad(gridLoadId, cPtLoad.UniqueId, cPtLoad.Name, nGridSurface, "", sAxis, dLoad, 0, nAxis, bIsProjected, OrientTo, iGridLoadType)
+            m_gsaObj.SetGridAreaLoad(gridLoadId, cPtLoad.UniqueId, cPtLoad.Name, nGridSurface, sPolyLine, sAxis, dLoad, 0, nAxis, bIsProjected, OrientTo, iGridLoadType)
         End If
         Return True
     End Function
@@ -2261,7 +2261,7 @@ Public Class ExportToGsaLogForm
         Else
             Return False
         End If
-        Return False
+        Return True
 
     End Function
 
@@ -2881,7 +2881,8 @@ Public Class ExportToGsaLogForm
     ''' <summary>
     ''' One pass of the edited-table write. With bIndexed True it writes rows that get a number from
     ''' the table or from a start index; with bIndexed False it writes the remaining rows at their
-    ''' current numbers. Each row is handled in exactly one of the two passes. A start index of 0 or
+    ''' current numbers, or the next free ones where a new row's is taken.
+    ''' Each row is handled in exactly one of the two passes. A start index of 0 or
     ''' less leaves that usage alone. A positive start S gives S, S+1, and so on in row order,
     ''' skipping numbers already in use; for example, column start 10 with 10 and 11 taken gives the
     ''' first column 12.
@@ -2973,18 +2974,20 @@ Public Class ExportToGsaLogForm
             symbol.GsaDesc = desc
             Dim enMat As GsaComUtil.MembMat = CType(-1, GsaComUtil.MembMat)
             enMat = symbol.SecMat
-            If updateSecTo Then
+            If updateSecTo OrElse Not symbol.sync Then
                 ' search for existing record
                 Dim existRec As Boolean = True
                 ' Moves past numbers that already hold a section. When the number came from a
                 ' start index, the counter follows, so the next row starts after the number found.
                 While existRec
-                    existRec = m_gsaObj.SectionExists(iSecNum, True)
+                    existRec = If(symbol.b2D, m_gsaObj.Section2DExists(iSecNum), m_gsaObj.SectionExists(iSecNum, True))
                     If existRec Then
                         iSecNum += 1
                         If Not bIndexFromTable Then
                             If symbol.Usage.Equals(GsaComUtil.SectionUsage.beam) Then
                                 nSecFramIndex = iSecNum
+                            ElseIf symbol.b2D Then
+                                nSec2dIndex = iSecNum
                             Else
                                 nSecColIndex = iSecNum
                             End If

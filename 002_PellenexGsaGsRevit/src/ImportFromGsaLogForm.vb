@@ -599,7 +599,8 @@ Public Class ImportFromGsaLogForm
     End Sub
 
     ''' <summary>
-    ''' Deletes grids in m_GridMap whose UniqueId is not the SID of any existing GSA grid line.
+    ''' Deletes grids in m_GridMap whose UniqueId is not the SID of any existing GSA grid line. With
+    ''' shared-parameter mapping, a grid whose number is still a GSA grid line is kept.
     ''' </summary>
     Private Sub DeleteGridLine()
         If (m_bGridUpdate = False) Then
@@ -627,8 +628,8 @@ Public Class ImportFromGsaLogForm
 
             If flagGL.Equals(True) Then
                 If m_bMapUsingSharedParam.Equals(True) Then
-                    If m_gsaObj.GridPlaneExists(iKey) Then
-                        Exit Sub
+                    If m_gsaObj.GridLineExists(iKey) Then
+                        Continue For
                     End If
                 End If
 
@@ -934,6 +935,9 @@ Public Class ImportFromGsaLogForm
         End If
 
         Dim gridElem As Grid = DirectCast(Me.m_revitObj.ActiveUIDocument.Document.GetElement(smSID), Grid)
+        If m_bMapUsingSharedParam AndAlso gridElem Is Nothing Then
+            Me.m_GridMap.TryGetValue(iGridGSA, gridElem)
+        End If
 
         If gridElem Is Nothing Then
             Me.CtrlLogExport.AppendRtf("Error updating from Grid Line " & iGridGSA.ToString() & "\par")
@@ -946,6 +950,12 @@ Public Class ImportFromGsaLogForm
         End If
 
         Dim nUpdated As Integer = 0
+
+        ' Angles in radians and the shift in GSA units, as in CreateGrid.
+        dAng1 *= Math.PI / 180
+        dAng2 *= Math.PI / 180
+        x += Origin.X / m_gsaObj.m_cfactor
+        y += Origin.Y / m_gsaObj.m_cfactor
 
         ' Only a translation is applied. The grid is moved so that its first end point meets the
         ' GSA start point.
@@ -987,13 +997,14 @@ Public Class ImportFromGsaLogForm
 
         Dim gridline As Grid = Nothing
         If bArc Then
-            ' The offset applies to X and Y only, because grids are planar.
-            Dim x0 As Double = x + Origin.X
-            Dim y0 As Double = y + Origin.Y
+            ' The offset applies to X and Y only, because grids are planar. Origin is in feet,
+            ' while x and y are still in GSA units.
+            Dim x0 As Double = x + Origin.X / m_gsaObj.m_cfactor
+            Dim y0 As Double = y + Origin.Y / m_gsaObj.m_cfactor
             gridline = RevitUtil.CreateGridLine_Arc(x0, y0, dAng1, dAng2, r, Me.m_revitObj, Me.m_gsaObj)
         Else
-            Dim x0 As Double = x + Origin.X
-            Dim y0 As Double = y + Origin.Y
+            Dim x0 As Double = x + Origin.X / m_gsaObj.m_cfactor
+            Dim y0 As Double = y + Origin.Y / m_gsaObj.m_cfactor
             gridline = RevitUtil.CreateGridLine_Line(x0, y0, r, dAng1, Me.m_revitObj, Me.m_gsaObj)
         End If
 
@@ -1202,9 +1213,9 @@ Public Class ImportFromGsaLogForm
                 ' class.
                 ShiftCoordinateToRevit(stNode)
                 m_gsaObj.ChangeUnits(stNode)
-                stX = stNode(0)
-                stY = stNode(1)
-                stZ = stNode(2)
+                stX = stNode(0) + Origin.X
+                stY = stNode(1) + Origin.Y
+                stZ = stNode(2) + Origin.Z
 
                 Dim enX As Double = 0
                 Dim enY As Double = 0
@@ -1214,9 +1225,9 @@ Public Class ImportFromGsaLogForm
 
                 ShiftCoordinateToRevit(enNode)
                 m_gsaObj.ChangeUnits(enNode)
-                enX = enNode(0)
-                enY = enNode(1)
-                enZ = enNode(2)
+                enX = enNode(0) + Origin.X
+                enY = enNode(1) + Origin.Y
+                enZ = enNode(2) + Origin.Z
 
                 ' The first collected family instance whose two analytical end points match wins.
                 ' Other candidates are not checked for ambiguity.
@@ -1487,14 +1498,16 @@ Public Class ImportFromGsaLogForm
                 End If
 
 
-                ' Force update deletes the element and rebuilds it. The new element has a new
-                ' UniqueId. The type is fetched before the delete so it can be passed to
-                ' ImportWallSlab.
+                ' Force update rebuilds the element, and deletes the old one only when a new one
+                ' was made. The new element has a new UniqueId.
                 If bForceUpdate Then
                     Dim fSymbol As Element = Me.m_revitObj.ActiveUIDocument.Document.GetElement(secSym.uid)
-                    Me.m_revitObj.ActiveUIDocument.Document.Delete(flr.Id)
-                    ImportWallSlab(nodeList, fSymbol, iElem, sTopo)
-                    bFlag = True
+                    bFlag = ImportWallSlab(nodeList, fSymbol, iElem, sTopo)
+                    If bFlag Then
+                        Me.m_revitObj.ActiveUIDocument.Document.Delete(flr.Id)
+                    Else
+                        Me.CtrlLogExport.AppendRtf("Element/Member that failed to be updated:  " + szEnt + "\par")
+                    End If
 
                 Else
                     ' Without force, only the type is swapped in place, so the element and its
@@ -1529,9 +1542,12 @@ Public Class ImportFromGsaLogForm
 
                 If bForceUpdate Then
                     Dim fSymbol As Element = Me.m_revitObj.ActiveUIDocument.Document.GetElement(secSym.uid)
-                    Me.m_revitObj.ActiveUIDocument.Document.Delete(wallElem.Id)
-                    ImportWallSlab(nodeList, fSymbol, iElem, sTopo)
-                    bFlag = True
+                    bFlag = ImportWallSlab(nodeList, fSymbol, iElem, sTopo)
+                    If bFlag Then
+                        Me.m_revitObj.ActiveUIDocument.Document.Delete(wallElem.Id)
+                    Else
+                        Me.CtrlLogExport.AppendRtf("Element/Member that failed to be updated:  " + szEnt + "\par")
+                    End If
 
                 Else
 
@@ -1605,9 +1621,11 @@ Public Class ImportFromGsaLogForm
 
     ''' <summary>
     ''' Creates walls or floors from each topology string. The kind comes from the type of e: a
-    ''' WallType makes walls and a FloorType makes floors. Any other type creates nothing.
+    ''' WallType makes walls and a FloorType makes floors. Any other type creates nothing. Returns
+    ''' True when a wall or floor was made.
     ''' </summary>
-    Private Sub ImportWallSlab(sTopos As List(Of String), e As Element, iElem As Integer, sName As String)
+    Private Function ImportWallSlab(sTopos As List(Of String), e As Element, iElem As Integer, sName As String) As Boolean
+        Dim bCreated As Boolean = False
         For Each sTopo As String In sTopos
             Dim curveres As New List(Of List(Of CurveArray))
             Dim curveDn As New List(Of List(Of CurveArray))
@@ -1628,12 +1646,13 @@ Public Class ImportFromGsaLogForm
                 ' With the category's import flag off, Return ends the whole loop, not only this
                 ' topology string.
                 If Not m_bwallImport Then
-                    Return
+                    Return False
                 End If
 
                 Dim sSymbol As WallType = DirectCast(e, WallType)
                 Dim walls As List(Of Wall) = RevitUtil.CreateWall(Me.m_revitObj, sSymbol, Me.m_mapLevels, curveres, curveDn)
                 For Each Item As Wall In walls
+                    bCreated = True
                     RevitUtil.SetElementName(Item, sName)
                     ' The SID is written only when exactly one wall or floor results. A topology
                     ' that yields several elements is not linked back, so a later update cannot
@@ -1647,12 +1666,13 @@ Public Class ImportFromGsaLogForm
 
             ElseIf TypeOf e Is FloorType Then
                 If Not m_bslabImport Then
-                    Return
+                    Return False
                 End If
 
                 Dim sSymbol As FloorType = DirectCast(e, FloorType)
                 Dim flrs As List(Of Floor) = RevitUtil.CreateFloor(Me.m_revitObj, sSymbol, Me.m_mapLevels, curveres, curveDn)
                 For Each Item As Floor In flrs
+                    bCreated = True
                     RevitUtil.SetElementName(Item, sName)
                     If (flrs.Count.Equals(1)) Then
                         Me.m_gsaObj.SetSid(m_sEnt, iElem, Item.UniqueId)
@@ -1663,7 +1683,8 @@ Public Class ImportFromGsaLogForm
 
             End If
         Next
-    End Sub
+        Return bCreated
+    End Function
 
     ''' <summary>
     ''' Creates Revit elements for one GSA entity. 2D members become walls or floors; everything
@@ -2240,7 +2261,8 @@ Public Class ImportFromGsaLogForm
                 Dim e As Boolean = RevitUtil.CompareXYZ(nodeEnd, Endlocation, m_TolCoorComparison)
                 If Not st Then
                     st = RevitUtil.CompareXYZ(nodeStart, Endlocation, m_TolCoorComparison)
-                    If (st) Then
+                    ' When both ends moved, only the heights show that the member runs the other way.
+                    If st OrElse (nodeEnd.Z - nodeStart.Z) * (Endlocation.Z - StartLocation.Z) < 0 Then
                         nodeStart = Nodes(1)
                         nodeEnd = Nodes(0)
                         bOrientation = False

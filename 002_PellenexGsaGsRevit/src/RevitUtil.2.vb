@@ -357,9 +357,8 @@ Partial Public Class RevitUtil
       Dim o As Object = iterParameter.Current
       If TypeOf o Is Parameter Then
         calcParameter = DirectCast(o, Parameter)
-        ' Only the definition name is lowercased, so parameterName must be passed in lower case to
-        ' match.
-        If parameterName = calcParameter.Definition.Name.ToLower Then
+        ' Case matters: a family may carry both "t" and "T".
+        If parameterName = calcParameter.Definition.Name Then
           bFoundParameter = True
         End If
       End If

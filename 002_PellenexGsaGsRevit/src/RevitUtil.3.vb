@@ -11,7 +11,8 @@ Partial Public Class RevitUtil
     ''' Searches loaded types of the given family for one whose size parameters match listDimension
     ''' within 0.01. The first match in collector order is returned. listDimension must hold as many
     ''' entries as the profile reads (1, 2, 4 or 6). Each matching family must carry the named
-    ''' parameters, since their values are read without a null check.
+    ''' parameters, since their values are read without a null check. With no match, the family's
+    ''' first type is duplicated and given the dimensions, which are in feet.
     ''' </summary>
     Public Shared Function LoopSymbol(ByRef HighLevelName As String, ByRef Revit_Family As String, ByRef sectionProfile As String, ByRef listDimension As List(Of Decimal), ByRef usage As DotNetHelpers.GsaComUtil.SectionUsage, ByRef revit As UI.UIApplication) As DB.FamilySymbol
 
@@ -76,9 +77,7 @@ Partial Public Class RevitUtil
                     End If
 
                     If sectionProfile.Equals("gi") = True Then
-                        ' The parameter name " D" includes a leading space and must match the
-                        ' family exactly.
-                        Dim parameter_D As Double = ParameterFromName(" D", oSymbol.Parameters.ForwardIterator).AsDouble
+                        Dim parameter_D As Double = ParameterFromName("D", oSymbol.Parameters.ForwardIterator).AsDouble
                         Dim parameter_Wt As Double = ParameterFromName("Wt", oSymbol.Parameters.ForwardIterator).AsDouble
                         Dim parameter_Wb As Double = ParameterFromName("Wb", oSymbol.Parameters.ForwardIterator).AsDouble
                         Dim parameter_Tt As Double = ParameterFromName("Tt", oSymbol.Parameters.ForwardIterator).AsDouble
@@ -91,9 +90,8 @@ Partial Public Class RevitUtil
                         Dim dimension_Tb As Double = Convert.ToDouble(listDimension(4))
                         Dim dimension_t As Double = Convert.ToDouble(listDimension(5))
 
-                        ' Tb is read but not part of this comparison.
                         If IsEqual(dimension_D, parameter_D, 0.01) AndAlso IsEqual(dimension_Wt, parameter_Wt, 0.01) AndAlso
-                             IsEqual(dimension_Wb, parameter_Wb, 0.01) AndAlso IsEqual(dimension_Tt, parameter_Tt, 0.01) AndAlso IsEqual(dimension_t, parameter_t, 0.01) Then
+                             IsEqual(dimension_Wb, parameter_Wb, 0.01) AndAlso IsEqual(dimension_Tt, parameter_Tt, 0.01) AndAlso IsEqual(dimension_Tb, parameter_Tb, 0.01) AndAlso IsEqual(dimension_t, parameter_t, 0.01) Then
                             Return oSymbol
                         End If
                     End If
@@ -106,6 +104,7 @@ Partial Public Class RevitUtil
 
         'Feet to millimetres
         Dim Feet As Double = 304.8
+        enumerator.Reset()
         While enumerator.MoveNext() = True
             'loop and insert family type
             If TypeOf enumerator.Current Is DB.FamilySymbol Then
@@ -128,9 +127,9 @@ Partial Public Class RevitUtil
 
                     If sectionProfile.Equals("r") = True Then
 
-                        Dim dimension_a As Double = Convert.ToDouble(listDimension(0)) * Feet
-                        Dim dimension_b As Double = Convert.ToDouble(listDimension(1)) * Feet
-                        Dim str_a As String = (Convert.ToInt32(dimension_a)).ToString & "x" & (Convert.ToInt32(dimension_b)).ToString
+                        Dim dimension_a As Double = Convert.ToDouble(listDimension(0))
+                        Dim dimension_b As Double = Convert.ToDouble(listDimension(1))
+                        Dim str_a As String = (Convert.ToInt32(dimension_a * Feet)).ToString & "x" & (Convert.ToInt32(dimension_b * Feet)).ToString
 
 
                         Dim newProfile As DB.FamilySymbol = CType(oSymbol.Duplicate("STD R " & str_a), DB.FamilySymbol)
@@ -151,13 +150,13 @@ Partial Public Class RevitUtil
                     If sectionProfile.Equals("i") = True OrElse sectionProfile.Equals("ub") = True OrElse sectionProfile.Equals("uc") = True _
                         OrElse sectionProfile.Equals("pfc") = True Then
 
-                        Dim dimension_Height As Double = Convert.ToDouble(listDimension(0)) * Feet
-                        Dim dimension_Width As Double = Convert.ToDouble(listDimension(1)) * Feet
-                        Dim dimension_b As Double = Convert.ToDouble(listDimension(2)) * Feet
-                        Dim dimension_c As Double = Convert.ToDouble(listDimension(3)) * Feet
+                        Dim dimension_Height As Double = Convert.ToDouble(listDimension(0))
+                        Dim dimension_Width As Double = Convert.ToDouble(listDimension(1))
+                        Dim dimension_b As Double = Convert.ToDouble(listDimension(2))
+                        Dim dimension_c As Double = Convert.ToDouble(listDimension(3))
 
-                        Dim str_Name As String = (Convert.ToInt32(dimension_Height)).ToString & "x" & (Convert.ToInt32(dimension_Width)).ToString _
-                            & "x" & (Convert.ToInt32(dimension_b)).ToString & "x" & (Convert.ToInt32(dimension_c)).ToString
+                        Dim str_Name As String = (Convert.ToInt32(dimension_Height * Feet)).ToString & "x" & (Convert.ToInt32(dimension_Width * Feet)).ToString _
+                            & "x" & (Convert.ToInt32(dimension_b * Feet)).ToString & "x" & (Convert.ToInt32(dimension_c * Feet)).ToString
 
                         Dim newProfile As DB.FamilySymbol = CType(oSymbol.Duplicate("STD R " & str_Name), DB.FamilySymbol)
                         Dim parameter__Height As DB.Parameter = ParameterFromName("Height", newProfile.Parameters.ForwardIterator)
@@ -190,47 +189,48 @@ Partial Public Class RevitUtil
                         Dim dimension_Tb As Double = Convert.ToDouble(listDimension(4))
                         Dim dimension_t As Double = Convert.ToDouble(listDimension(5))
 
-                        Dim str_Name As String = (Convert.ToInt32(dimension_D)).ToString & "x" & (Convert.ToInt32(dimension_Wt)).ToString & "x" & (Convert.ToInt32(dimension_Wb)).ToString & "x" & (Convert.ToInt32(dimension_Tt)).ToString _
-                            & (Convert.ToInt32(dimension_Tb)).ToString & "x" & (Convert.ToInt32(dimension_t)).ToString
-                        Dim parameter_D As DB.Parameter = ParameterFromName(" D", oSymbol.Parameters.ForwardIterator)
+                        Dim str_Name As String = (Convert.ToInt32(dimension_D * Feet)).ToString & "x" & (Convert.ToInt32(dimension_Wt * Feet)).ToString & "x" & (Convert.ToInt32(dimension_Wb * Feet)).ToString & "x" & (Convert.ToInt32(dimension_Tt * Feet)).ToString _
+                            & "x" & (Convert.ToInt32(dimension_Tb * Feet)).ToString & "x" & (Convert.ToInt32(dimension_t * Feet)).ToString
+                        Dim newProfile As DB.FamilySymbol = CType(oSymbol.Duplicate("STD GI " & str_Name), DB.FamilySymbol)
+                        Dim parameter_D As DB.Parameter = ParameterFromName("D", newProfile.Parameters.ForwardIterator)
 
                         If Not parameter_D Is Nothing Then
                             parameter_D.Set(dimension_D)
                         End If
 
-                        parameter_D = ParameterFromName("Wt", oSymbol.Parameters.ForwardIterator)
+                        parameter_D = ParameterFromName("Wt", newProfile.Parameters.ForwardIterator)
 
                         If Not parameter_D Is Nothing Then
                             parameter_D.Set(dimension_Wt)
                         End If
 
-                        parameter_D = ParameterFromName("Wb", oSymbol.Parameters.ForwardIterator)
+                        parameter_D = ParameterFromName("Wb", newProfile.Parameters.ForwardIterator)
 
                         If Not parameter_D Is Nothing Then
                             parameter_D.Set(dimension_Wb)
                         End If
 
 
-                        parameter_D = ParameterFromName("Tt", oSymbol.Parameters.ForwardIterator)
+                        parameter_D = ParameterFromName("Tt", newProfile.Parameters.ForwardIterator)
 
                         If Not parameter_D Is Nothing Then
                             parameter_D.Set(dimension_Tt)
                         End If
 
 
-                        parameter_D = ParameterFromName("Tb", oSymbol.Parameters.ForwardIterator)
+                        parameter_D = ParameterFromName("Tb", newProfile.Parameters.ForwardIterator)
 
                         If Not parameter_D Is Nothing Then
                             parameter_D.Set(dimension_Tb)
                         End If
 
 
-                        parameter_D = ParameterFromName("t", oSymbol.Parameters.ForwardIterator)
+                        parameter_D = ParameterFromName("t", newProfile.Parameters.ForwardIterator)
 
                         If Not parameter_D Is Nothing Then
                             parameter_D.Set(dimension_t)
                         End If
-
+                        Return newProfile
 
                     End If
                 End If

@@ -44,4 +44,24 @@ Public Class MappingTests
         Assert.False(RevitUtil.LoadFamilySymbol2D(uiApp, "Slab 300", "Slabs.rfa", uid, False))
     End Sub
 
+    <Theory>
+    <InlineData("r", "h b", "600 300", "STD R 600x300")>
+    <InlineData("ub", "Height Width Flange_Thickness Web_Thickness", "400 200 16 10", "400x200x16x10")>
+    <InlineData("gi", "D Wt Wb Tt Tb t", "900 300 400 20 30 12", "STD GI 900x300x400x20x30x12")>
+    Public Sub ASizeNoTypeHasBecomesANewTypeInFeet(ByVal profile As String, ByVal parameters As String, ByVal millimetres As String, ByVal name As String)
+        Dim uiApp = Project()
+        Dim names = parameters.Split().Select(Function(n) n.Replace("_", " ")).ToList()
+        Dim sizes = millimetres.Split().Select(Function(mm) Decimal.Parse(mm) / 304.8D).ToList()
+        ' the family's one type differs in the last size but one alone (for "gi", the bottom flange)
+        Dim template = uiApp.ActiveUIDocument.Document.Add(New FamilySymbol With {.FamilyName = "Beams"})
+        For i As Integer = 0 To names.Count - 1
+            template.AddParameter(names(i), StorageType.Double, If(i = names.Count - 2, 5.0, CDbl(sizes(i))))
+        Next
+        Dim made = RevitUtil.LoopSymbol("", "Beams", profile, sizes, Nothing, uiApp)
+        Assert.EndsWith(name, made.Name)
+        Assert.Equal(sizes.Select(Function(s) CDbl(s)), names.Select(Function(n) made.LookupParameter(n).AsDouble()))
+        Assert.Equal(5.0, template.LookupParameter(names(names.Count - 2)).AsDouble())
+        Assert.Same(made, RevitUtil.LoopSymbol("", "Beams", profile, sizes, Nothing, uiApp))
+    End Sub
+
 End Class

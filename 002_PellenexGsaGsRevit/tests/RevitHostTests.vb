@@ -38,11 +38,25 @@ Public Class RevitHostTests
         Return IO.File.ReadAllLines(file).Select(Function(l) l.Split(ControlChars.Tab)).Where(Function(f) f(0) = keyword).ToList()
     End Function
 
+    ''' <summary>Adds the lines to the example model and exports it, with the steps taken on the mapping form.</summary>
+    Private Function Export(ByVal steps As String, ByVal ParamArray lines As String()) As String
+        IO.File.AppendAllLines(Path.Combine(dir, "model.txt"), lines)
+        Assert.Equal(0, Run(dir, "export", "model.txt", "--out", "exported.txt", "--press", "ExportToGsaForm.okButton;" & steps & ";ModifyMapping.btnOK;ExportToGsaLogForm.closeButton"))
+        Return Path.Combine(dir, "model.gwb")
+    End Function
+
+    ''' <summary>Updates the example model from its export with the wizard's options set, and gives the saved document.</summary>
+    Private Function Update(ByVal ParamArray options As String()) As String()
+        Assert.Equal(0, Run(dir, "update", "model.txt", "--out", "updated.txt", "--press",
+            "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=model.gwb;" & String.Concat(options.Select(Function(o) "ImportFromGsaForm." & o & ";")) &
+            "ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
+        Return IO.File.ReadAllLines(Path.Combine(dir, "updated.txt"))
+    End Function
+
     <Fact>
     Public Sub ExportWritesTheModelsFrameAndSlabToGsa()
         Dim dir As String = Work()
-        Assert.Equal(0, Run(dir, "export", "model.txt", "--out", "saved.txt", "--press", "ExportToGsaForm.okButton;ModifyMapping.btnOK;ExportToGsaLogForm.closeButton"))
-        Dim gwb As String = Path.Combine(dir, "model.gwb")
+        Dim gwb As String = Export("")
         ' four columns on two levels: eight nodes; four columns, four beams and the slab
         Assert.Equal(8, Records(gwb, "NODE").Count)
         Dim members = Records(gwb, "MEMB")
@@ -115,24 +129,78 @@ Public Class RevitHostTests
     <Fact>
     Public Sub UpdateFromTheExportedFileFindsEveryElementByItsSidAndMovesAColumnMovedInGsa()
         Dim dir As String = Work()
-        Assert.Equal(0, Run(dir, "export", "model.txt", "--out", "exported.txt", "--press", "ExportToGsaForm.okButton;ModifyMapping.btnOK;ExportToGsaLogForm.closeButton"))
-        ' in GSA, the column at the origin moves 1 m along -x and its foot rises 0.5 m
-        Dim gwb As String = Path.Combine(dir, "model.gwb")
+        Dim gwb As String = Export("")
+        ' in GSA, the column at the origin is drawn from the top down, moves 1 m along -x and its foot rises 0.5 m
         IO.File.WriteAllLines(gwb, IO.File.ReadAllLines(gwb).Select(Function(l) l.Split(ControlChars.Tab)).Select(Function(f)
             If f(0) = "NODE" AndAlso (f(1) = "1" OrElse f(1) = "2") Then f(4) = "-1"
             If f(0) = "NODE" AndAlso f(1) = "1" Then f(6) = "0.5"
+            If f(0) = "MEMB" AndAlso f(1) = "1" Then f(7) = "2 1"
             Return String.Join(ControlChars.Tab, f)
         End Function))
-        Assert.Equal(0, Run(dir, "update", "model.txt", "--out", "updated.txt", "--press",
-            "MessageBoxForm.Yes;ImportFromGsaForm.gsaFilenameTextBox=model.gwb;ImportFromGsaForm.NextButton;ImportFromGsaForm.NextButton;ImportFromGsaLogForm.closeButton"))
+        Dim updated As String() = Update()
         ' the export's model sid is read back, so nothing is created twice
         Assert.DoesNotContain("not exported from a GsRevit session", IO.File.ReadAllText(Path.Combine(dir, "model.rtf")))
-        Dim exported As String() = IO.File.ReadAllLines(Path.Combine(dir, "exported.txt")), updated As String() = IO.File.ReadAllLines(Path.Combine(dir, "updated.txt"))
+        Dim exported As String() = IO.File.ReadAllLines(Path.Combine(dir, "exported.txt"))
         Assert.Equal(exported.Length, updated.Length)
         ' the column, from its raised foot to its top level, and the two beams on its top
         Assert.Contains("column|UC-Universal Columns|UC203x203x46|Level 1|Level 2|-3.28084,0,1.64042|-3.28084,0,13.123", updated)
         Assert.Equal(3, updated.Except(exported).Count())
         Assert.Equal(2, updated.Count(Function(l) l.StartsWith("beam|") AndAlso l.Contains("-3.28084,0,13.123")))
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesALineLoadAsOneAndAPointLoadAtItsPoint()
+        Work()
+        Dim gwb As String = Export("", "lineload|Cladding|DL1|0,0,-5|0,0,13.123|10,0,13.123", "pointload|Plant|DL1|0,0,-7|10,5,13.123")
+        Assert.Single(Records(gwb, "LOAD_GRID_AREA"))
+        Assert.Equal({"Z", "-5", "-5"}, Records(gwb, "LOAD_GRID_LINE").Single().Skip(6).Take(3))
+        Assert.Equal({"3.048", "1.524", "1", "Z", "-7"}, Records(gwb, "LOAD_GRID_POINT").Single().Skip(4).Take(5))
+    End Sub
+
+    <Fact>
+    Public Sub ExportNumbersSectionsAnd2DPropertiesApartAndOverwritesNone()
+        Work()
+        ' the column types take 2, which the beams had, and 3; the slab is given 5, where the 2D numbers start
+        Dim gwb As String = Export("ModifyMapping.txtColumn=2;ModifyMapping.txt2dstarting=5;ModifyMapping.dgupdateSectionInfo[2,4]=5",
+            "walltype|Wall 200|0.6562|Concrete C30", "wall|Wall 200|Level 1|0,0|19.685,0|13.123",
+            "symbol|UC-Universal Columns|UC254x254x73|Structural Columns|Steel S355", "column|UC-Universal Columns|UC254x254x73|Level 1|Level 2|30,0")
+        Assert.Equal({"2 CAT UC UC203x203x46", "3 CAT UC UC254x254x73", "4 CAT UB UB305x165x40"}, Records(gwb, "PROP_SEC").Select(Function(s) s(1) & " " & s(6)))
+        Assert.Equal({"5", "6"}, Records(gwb, "PROP_2D").Select(Function(p) p(1)))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateShiftsGridsLikeMembersAndDeletesOnlyThoseGoneFromGsa()
+        Work()
+        Dim gwb As String = Export("", "grid|A|0,0,0|10,0,0|1", "grid|B|0,5,0|10,5,0|2", "grid|C|0,10,0|10,10,0|3", "grid|D|0,9.84252,0|-9.84252,0,0|4|-6.959713,6.959713,0")
+        ' in GSA, lines 1 and 3 are deleted, line 2 loses its sid and a line 5 is drawn
+        IO.File.WriteAllLines(gwb, IO.File.ReadAllLines(gwb).Where(Function(l) Not Text.RegularExpressions.Regex.IsMatch(l, "^(GRID_LINE\t[13]|SID_GRID_LINE\t[123])\t")) _
+            .Append("GRID_LINE,5,E,LINE,0,0,3.048,0,0".Replace(",", vbTab)))
+        Assert.Equal({"grid|B|2,5,0|12,5,0", "grid|D|2,9.84252,0|-7.84252,0,0", "grid|E|2,0,0|12,0,0"},
+            Update("txtX=2", "chkGridUpdate", "chkdelete", "chkMismatchID").Where(Function(l) l.StartsWith("grid|")))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateByCoordinatesFindsTheShiftedFrames()
+        Work()
+        Dim gwb As String = Export("")
+        ' the GSA model lies 10 ft along -x, and the shift takes it back
+        IO.File.WriteAllLines(gwb, IO.File.ReadAllLines(gwb).Select(Function(l) l.Split(ControlChars.Tab)).Select(Function(f)
+            If f(0) = "NODE" Then f(4) = Str(Val(f(4)) - 3.048).Trim()
+            Return String.Join(ControlChars.Tab, f)
+        End Function))
+        Assert.Equal(8, Update("txtX=10", "rbCoordinate").Count(Function(l) l.StartsWith("column|") OrElse l.StartsWith("beam|")))
+    End Sub
+
+    <Theory>
+    <InlineData("chkSlabImport=false", "floor|Slab 200|Level 2|0,0,", "wall|Wall 200|Level 1|21.685,0,0|2,0,0")>
+    <InlineData("chkWallImport=false", "floor|Slab 200|Level 2|21.685,0,", "wall|Wall 200|Level 1|0,0,")>
+    Public Sub ForceUpdateKeepsWhatItCannotRebuild(ByVal importOff As String, ByVal floor As String, ByVal wall As String)
+        Work()
+        Export("", "walltype|Wall 200|0.6562|Concrete C30", "wall|Wall 200|Level 1|0,0|19.685,0|13.123")
+        ' the one that is rebuilt shows the shift
+        Dim updated As String() = Update("txtX=2", "chkForceUpdate", importOff)
+        Assert.StartsWith(floor, updated.Single(Function(l) l.StartsWith("floor|")))
+        Assert.StartsWith(wall, updated.Single(Function(l) l.StartsWith("wall|")))
     End Sub
 
 End Class

@@ -605,7 +605,7 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
             Return Highest("MAT")
         End Function
 
-        ''' <summary>Whether the section is there; with bRecord the answer is kept until ClearSectionExistsInfo.</summary>
+        ''' <summary>Whether the section is there; with bRecord the answer is kept until the section is written or ClearSectionExistsInfo.</summary>
         Public Function SectionExists(ByVal num As Integer, ByVal bRecord As Boolean) As Boolean
             If bRecord AndAlso m_sectionsExisting.ContainsKey(num) Then Return m_sectionsExisting(num)
             Dim e As Boolean = Exists("PROP_SEC", num)
@@ -635,6 +635,7 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
             Dim matText As String = If(mat < 0, FieldAt(Rec("PROP_SEC", num), 4), mat.ToString())
             SetRec("PROP_SEC", num, name, "NO_RGB", If(matText = "", MembMat.mmUNDEF.ToString(), matText), matNum, desc, usage.ToString(), If(justification, ""))
             SetSid("PROP_SEC", num, sid)
+            m_sectionsExisting.Remove(num)
             Return num
         End Function
 
@@ -949,7 +950,7 @@ Namespace Global.Pellenex.Gsa.DotNetHelpers
         End Function
 
         ''' <summary>
-        ''' Writes a grid load: keyword by type, num, name, grid surface, polyline, axis number,
+        ''' Writes a grid load: keyword by type, num, name, grid surface, polyline (x, y for a point load), axis number,
         ''' direction, value, second value, projected, orientation to the global axes.
         ''' </summary>
         Public Function SetGridAreaLoad(ByVal num As Integer, ByVal sid As String, ByVal name As String, ByVal surface As Integer, ByVal polyline As String, ByVal axis As String, ByVal value As Double, ByVal value2 As Double, ByVal axisNum As Integer, ByVal projected As Boolean, ByVal orientGlobal As Boolean, ByVal type As GridLoadType) As Integer
