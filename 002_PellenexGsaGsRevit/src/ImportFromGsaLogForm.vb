@@ -1498,16 +1498,10 @@ Public Class ImportFromGsaLogForm
                 End If
 
 
-                ' Force update rebuilds the element, and deletes the old one only when a new one
-                ' was made. The new element has a new UniqueId.
+                ' Force update rebuilds the element. The new element has a new UniqueId.
                 If bForceUpdate Then
                     Dim fSymbol As Element = Me.m_revitObj.ActiveUIDocument.Document.GetElement(secSym.uid)
-                    bFlag = ImportWallSlab(nodeList, fSymbol, iElem, sTopo)
-                    If bFlag Then
-                        Me.m_revitObj.ActiveUIDocument.Document.Delete(flr.Id)
-                    Else
-                        Me.CtrlLogExport.AppendRtf("Element/Member that failed to be updated:  " + szEnt + "\par")
-                    End If
+                    bFlag = RebuildWallSlab(flr, nodeList, fSymbol, iElem, sTopo)
 
                 Else
                     ' Without force, only the type is swapped in place, so the element and its
@@ -1542,12 +1536,7 @@ Public Class ImportFromGsaLogForm
 
                 If bForceUpdate Then
                     Dim fSymbol As Element = Me.m_revitObj.ActiveUIDocument.Document.GetElement(secSym.uid)
-                    bFlag = ImportWallSlab(nodeList, fSymbol, iElem, sTopo)
-                    If bFlag Then
-                        Me.m_revitObj.ActiveUIDocument.Document.Delete(wallElem.Id)
-                    Else
-                        Me.CtrlLogExport.AppendRtf("Element/Member that failed to be updated:  " + szEnt + "\par")
-                    End If
+                    bFlag = RebuildWallSlab(wallElem, nodeList, fSymbol, iElem, sTopo)
 
                 Else
 
@@ -1569,6 +1558,19 @@ Public Class ImportFromGsaLogForm
             Me.CtrlLogExport.AppendRtf("Error updating model \par")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Deletes the old wall or floor only when a new one was made; otherwise logs the failure.
+    ''' </summary>
+    Private Function RebuildWallSlab(eOld As Element, sTopos As List(Of String), e As Element, iElem As Integer, sName As String) As Boolean
+        If Not ImportWallSlab(sTopos, e, iElem, sName) Then
+            Me.CtrlLogExport.AppendRtf("Element/Member that failed to be updated:  " + iElem.ToString + "\par")
+            Return False
+        End If
+
+        Me.m_revitObj.ActiveUIDocument.Document.Delete(eOld.Id)
+        Return True
+    End Function
 
     ''' <summary>
     ''' Dispatches on the Revit element, not on the GSA entity type.

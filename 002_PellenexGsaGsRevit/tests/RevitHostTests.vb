@@ -126,15 +126,17 @@ Public Class RevitHostTests
         Assert.Contains("Number of new Elements = 0", IO.File.ReadAllText(Path.Combine(dir, "empty.rtf")))
     End Sub
 
-    <Fact>
-    Public Sub UpdateFromTheExportedFileFindsEveryElementByItsSidAndMovesAColumnMovedInGsa()
+    <Theory>
+    <InlineData("1 2")>
+    <InlineData("2 1")>
+    Public Sub UpdateFromTheExportedFileFindsEveryElementByItsSidAndMovesAColumnMovedInGsa(ByVal topology As String)
         Dim dir As String = Work()
         Dim gwb As String = Export("")
-        ' in GSA, the column at the origin is drawn from the top down, moves 1 m along -x and its foot rises 0.5 m
+        ' in GSA, the column at the origin, drawn upwards or downwards, moves 1 m along -x and its foot rises 0.5 m
         IO.File.WriteAllLines(gwb, IO.File.ReadAllLines(gwb).Select(Function(l) l.Split(ControlChars.Tab)).Select(Function(f)
             If f(0) = "NODE" AndAlso (f(1) = "1" OrElse f(1) = "2") Then f(4) = "-1"
             If f(0) = "NODE" AndAlso f(1) = "1" Then f(6) = "0.5"
-            If f(0) = "MEMB" AndAlso f(1) = "1" Then f(7) = "2 1"
+            If f(0) = "MEMB" AndAlso f(1) = "1" Then f(7) = topology
             Return String.Join(ControlChars.Tab, f)
         End Function))
         Dim updated As String() = Update()
