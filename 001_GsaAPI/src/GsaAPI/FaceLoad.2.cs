@@ -68,7 +68,7 @@ namespace GsaAPI
         }
 
         /// <summary>
-        /// The type can only be read here. It is cast from the native Load2D enum, so the numeric
+        /// The type is cast to and from the native Load2D enum, so the numeric
         /// values must stay in line.
         /// </summary>
         public unsafe FaceLoadType Type

@@ -608,7 +608,7 @@ namespace GsaAPI
     /// </summary>
     public unsafe string DirectionAsString()
     {
-      // For example, a load in Direction.Xx returns "Xx". An unmatched native value yields its
+      // For example, a load in Direction.XX returns "XX". An unmatched native value yields its
       // number as text.
       Pellenex.Direction direction = Pellenex.Data.CBeamLoad.GetDirection(Wrapped());
       GC.KeepAlive(this);
